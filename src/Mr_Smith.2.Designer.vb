@@ -1,0 +1,53 @@
+Partial Class Mr_Smith
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Rotate_SC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Rotate_SL As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Rotate_SR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PararelElement As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Rotate_PX As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Rotare_PC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Rotate_PL As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Rotate_PR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Rotate_Line As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Rotate_Line_M As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Rotate_Line_W As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Rotate_Line_P As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_Circle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CircleConstR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CircleConstG As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CircleConstX As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CircleConstB As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConjugatePoint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CircleConstSWR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EraseCarsor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EraseCircleR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EraseCircleG As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EraseCircleX As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EraseCircleB As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EraseConj As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EraseCircleSWR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_option As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Z_chart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Y_chart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents I_chart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SWRcursor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawSWRCircle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EraseSWRCircle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Qcursor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrawQcursor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EraseQcursor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents S_Imported As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EraseImportCsr As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_tool As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyChart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Chart2ClipBoard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MarkersTable2ClipBoard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AllMarkers2ClipBoard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ActiveMarker2Clipboard As System.Windows.Forms.ToolStripMenuItem
+End Class
