@@ -506,7 +506,7 @@ Class UTL1
         Return GMK
     End Function
 
-    Friend Function KMG(ByVal Su As String, ByRef KMGerr As Boolean) As Double
+    Friend Function KMG(ByVal Su As String, Optional ByRef KMGerr As Boolean = False) As Double
         Dim ChkTrue As Boolean = True
         Dim ChkFalse As Boolean = False
         Dim ptc As Boolean = True   ''すべて文字列が0-9ならtrue->FALSE

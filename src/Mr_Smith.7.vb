@@ -396,7 +396,7 @@ Private Sub ImportCsrMain(ByVal tp As Integer)
             ' selected file-name change to JobName
             If LoadCsrCsv(tp, t) = True Then
                 ' Only the last 50 characters of the path are kept.
-                CsrRec(i).OperandTxt = Right(JobName, 50)
+                CsrRec(i).OperandTxt = Microsoft.VisualBasic.Right(JobName, 50)
                 TypCsrName.ShowDialog()
                 MainWindow.Refresh() 'it can rewrite marker information.
             Else

@@ -370,7 +370,7 @@ Partial Class Mr_Smith
                             ErrMsg = Msg.LoadMkrErrMsg6
                             ' Each point must be within 0.001 percent of the current sweep. At 1
                             ' GHz that allows 10 kHz either way, so 1000.005 MHz passes.
-                            tmpFrq = frequency(i) / Sys.frequency(i)
+                            tmpFrq = frequency(i) / Mr_Smith_common.frequency(i)
                             If tmpFrq > 1.00001 Or tmpFrq < 0.99999 Then
                                 GoTo L1
                             End If
@@ -378,7 +378,7 @@ Partial Class Mr_Smith
                         Next
                         Input(1, Head.Ep)
                         ErrMsg = Msg.LoadMkrErrMsg7
-                        If Head.Ep = Sys.Output Then
+                        If Head.Ep = Ep Then
                             ErrMsg = Msg.LoadMkrErrMsg1
                             Input(1, Head.ActiveMkr)
                             Input(1, Head.LastMkr)
@@ -524,7 +524,7 @@ L1:
                     frequency(l) = Mkr(l, 0).frq
                     If Fchk Then
                         ErrMsg = Msg.LoadMkrErrMsg6
-                        flag = Chk_equal_data(frequency(l), Sys.frequency(l))
+                        flag = Chk_equal_data(frequency(l), Mr_Smith_common.frequency(l))
                         If Not flag Then GoTo L1
                     End If
                 Next
