@@ -45,9 +45,25 @@ PrepareMain:                            'VB.NET 変更
         '   ↑○VB.NET対応 25/4/21
         On Error GoTo 0                        'VB.NET 変更
 
+        AddHandler Application.Idle, AddressOf EnableAfterDialog
+
         ' Blocks until the main window closes, which ends the program.
         Mr_Smith.ShowDialog()
 
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono, ShowDialog disables the open windows and enables them again only when the
+    ''' dialog is closed, not when it is disposed as this program's dialogs are. Once no dialog is
+    ''' open any more, the windows are enabled again.
+    ''' </summary>
+    Private Shared Sub EnableAfterDialog(sender As Object, e As EventArgs)
+        Dim forms = Application.OpenForms.Cast(Of Form)().ToList()
+        If forms.All(Function(f) Not f.Modal OrElse f Is Mr_Smith) Then
+            For Each f In forms
+                If Not f.Enabled Then f.Enabled = True
+            Next
+        End If
     End Sub
 
 End Class
