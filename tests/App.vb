@@ -12,9 +12,16 @@ Public Module App
     Friend Main As Mr_Smith
     ''' <summary>The texts of the message boxes the program showed, latest last.</summary>
     Friend ReadOnly Messages As New List(Of String)
+    Private ReadOnly Failures As New List(Of Exception)
+
+    Private Started As Boolean
 
     Friend Sub Start()
-        If Main IsNot Nothing Then Return
+        If Started Then
+            Assert.NotNull(Main)
+            Return
+        End If
+        Started = True
         If IO.File.Exists("Mr_Smith.ini") Then IO.File.Delete("Mr_Smith.ini")
         OnDialog(Of SetCondition)(Sub(f) f.OK_button.PerformClick())
         Dim program As New Thread(
@@ -28,13 +35,11 @@ Public Module App
         program.IsBackground = True
         program.Start()
         Dim limit = DateTime.Now.AddSeconds(60)
-        Do While DateTime.Now < limit
-            Dim f = Application.OpenForms.OfType(Of Mr_Smith)().FirstOrDefault()
-            If f IsNot Nothing AndAlso Scrn.Init AndAlso f.Visible AndAlso Not f.Timer1.Enabled Then Main = f : Exit Do
+        Do While Main Is Nothing AndAlso DateTime.Now < limit
             Thread.Sleep(100)
         Loop
         Assert.NotNull(Main)
-        Ui(Sub() Application.DoEvents())
+        AllAnswered()
     End Sub
 
     ''' <summary>Answers the next open window of type T with the action.</summary>
@@ -58,28 +63,144 @@ Public Module App
         End SyncLock
     End Sub
 
+    Private ReadOnly Seen As New Dictionary(Of Form, Integer)
+
+    ''' <summary>
+    ''' Mono's dialog loop sees its dialog gone only when a message comes back from the queue, and
+    ''' a timer brings none: an empty message posted to the main window does.
+    ''' </summary>
+    Private Sub Wake()
+        Dim forms = GetType(Form).Assembly
+        Dim xplat = forms.GetType("System.Windows.Forms.XplatUI")
+        Dim msg = forms.GetType("System.Windows.Forms.Msg")
+        Dim empty = [Enum].ToObject(msg, 0)
+        xplat.GetMethod("PostMessage", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public,
+                        Nothing, {GetType(IntPtr), msg, GetType(IntPtr), GetType(IntPtr)}, Nothing) _
+            .Invoke(Nothing, New Object() {If(Main Is Nothing, Application.OpenForms(0).Handle, MainHandle), empty, IntPtr.Zero, IntPtr.Zero})
+    End Sub
+
+    ''' <summary>A window is answered a few ticks after it was first seen, once it is up and waiting.</summary>
+    Private OpenNow As String = ""
+    Private MainHandle As IntPtr
+
     Private Sub Answer(sender As Object, e As EventArgs)
+        OpenNow = String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Visible & ":" & f.Modal)) & $" pending {Pending.Count} at {DateTime.Now:HH:mm:ss.fff}" 
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Main Is Nothing AndAlso TypeOf f Is Mr_Smith AndAlso Scrn.Init AndAlso f.Visible _
+                AndAlso Not DirectCast(f, Mr_Smith).Timer1.Enabled Then
+                MainHandle = f.Handle
+                Main = DirectCast(f, Mr_Smith)
+            End If
             If Not f.Visible Then Continue For
+            Dim ticks As Integer
+            Seen.TryGetValue(f, ticks)
+            Seen(f) = ticks + 1
+            If ticks < 3 Then Continue For
             Dim hit As Tuple(Of Func(Of Form, Boolean), Action(Of Form)) = Nothing
             SyncLock Pending
                 hit = Pending.FirstOrDefault(Function(p) p.Item1(f))
                 If hit IsNot Nothing Then Pending.Remove(hit)
             End SyncLock
-            If hit IsNot Nothing Then hit.Item2.Invoke(f) : Return
+            If hit IsNot Nothing Then
+                ' Run from the message queue rather than inside this timer's tick, so that a window
+                ' the answer opens can be answered in turn.
+                Dim form = f
+                f.BeginInvoke(New Action(
+                    Sub()
+                        Try
+                            hit.Item2.Invoke(form)
+                        Catch ex As Exception
+                            Failures.Add(ex)
+                        End Try
+                        Wake()
+                    End Sub))
+                Return
+            End If
         Next
     End Sub
 
     ''' <summary>Runs the action on the program's thread; dialogs it opens are answered meanwhile.</summary>
     Friend Sub Ui(action As Action)
-        Main.Invoke(action)
+        Dim run = Main.BeginInvoke(action)
+        Dim limit = DateTime.Now.AddSeconds(30)
+        Do Until run.AsyncWaitHandle.WaitOne(300) OrElse DateTime.Now > limit
+            Wake()
+        Loop
+        If Not run.IsCompleted Then
+            Dim open = OpenNow
+            ' The windows left open are disposed, so that the next test finds the program free.
+            SyncLock Pending
+                Pending.Clear()
+                Pending.Add(Tuple.Create(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) f IsNot Main, Sub(f) f.Dispose()))
+            End SyncLock
+            run.AsyncWaitHandle.WaitOne(10000)
+            SyncLock Pending
+                Pending.Clear()
+            End SyncLock
+            Throw New TimeoutException($"The program did not come back; open windows: {open}; failed {String.Join("|", Failures)}")
+        End If
+        Main.EndInvoke(run)
     End Sub
+
+    ''' <summary>
+    ''' File > New: answers the save prompt with No where one comes and confirms the calculating
+    ''' condition, after setting it with the action given.
+    ''' </summary>
+    Friend Sub NewCalculation(Optional condition As Action(Of SetCondition) = Nothing)
+        If Not MkrSave Then OnMessage(DialogResult.No)
+        OnDialog(Of SetCondition)(
+            Sub(d)
+                d.FrqSweepMode.Checked = False
+                Type(d.CtrFrq, "1G")
+                If condition IsNot Nothing Then condition(d)
+                d.OK_button.PerformClick()
+            End Sub)
+        Ui(Sub() Main.All_Clear.PerformClick())
+        AllAnswered()
+    End Sub
+
+    ''' <summary>Opens the menu as a user does (its items are enabled there), then clicks the item.</summary>
+    Friend Sub Click(menu As ToolStripMenuItem, item As ToolStripItem)
+        Ui(Sub()
+               menu.PerformClick()
+               menu.HideDropDown()
+               item.PerformClick()
+           End Sub)
+    End Sub
+
+    ''' <summary>Presses a mouse button on the chart at the point of reflection coefficient re + j im.</summary>
+    Friend Sub MouseOnChart(button As MouseButtons, re As Double, im As Double, Optional move As Boolean = False)
+        Ui(Sub()
+               Dim x = CInt(MsCsr.Xo + re * MsCsr.radius)
+               Dim y = CInt(MsCsr.Yo - im * MsCsr.radius)
+               Dim name = If(move, "OnMouseMove", "OnMouseDown")
+               GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                   .Invoke(Main.MainWindow, New Object() {New MouseEventArgs(button, 1, x, y, 0)})
+           End Sub)
+    End Sub
+
+    ''' <summary>Types the text into the box and leaves it, which runs the dialog's own check.</summary>
+    Friend Sub Type(box As Control, text As String)
+        box.Text = text
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(box, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The active marker at the active frequency as a reflection coefficient.</summary>
+    Friend Function Active() As Marker
+        Return Mkr(Active_frq, ActiveMarker)
+    End Function
 
     ''' <summary>Asserts that every dialog and message box expected was answered.</summary>
     Friend Sub AllAnswered()
         SyncLock Pending
             Dim left = Pending.Count
             Pending.Clear()
+            If Failures.Count > 0 Then
+                Dim first = Failures(0)
+                Failures.Clear()
+                Throw New Exception("A dialog's answer failed", first)
+            End If
             Assert.Equal(0, left)
         End SyncLock
     End Sub

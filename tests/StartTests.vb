@@ -6,7 +6,6 @@ Public Class StartTests
     <Fact>
     Public Sub StartShowsChartAfterConditionDialog()
         App.Start()
-        App.AllAnswered()
         Dim chart As Bitmap = Nothing
         App.Ui(Sub() chart = New Bitmap(App.Main.MainWindow.Image))
         Dim colours As New HashSet(Of Integer)

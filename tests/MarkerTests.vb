@@ -1,0 +1,128 @@
+Public Class MarkerTests
+    Public Sub New()
+        App.Start()
+        App.NewCalculation()
+    End Sub
+
+    Private Shared Sub SetByDialog(item As ToolStripMenuItem, re As String, im As String)
+        App.OnDialog(Of SetMarker)(Sub(d)
+                                       d.ZRe.Text = re
+                                       d.ZIm.Text = im
+                                       d.OK_button.PerformClick()
+                                   End Sub)
+        App.Click(App.Main.M_marker, item)
+        App.AllAnswered()
+    End Sub
+
+    ''' <summary>25+j25 Ω at Z0 50 Ω is Γ = -0.2+j0.4; 20 mS is the centre; 0.5∠90° is j0.5.</summary>
+    <Fact>
+    Public Sub TypedMarkersLandAtTheirReflectionCoefficient()
+        SetByDialog(App.Main.Pset_Z, "25", "25")
+        Assert.Equal(-0.2, App.Active().Re, 6)
+        Assert.Equal(0.4, App.Active().Im, 6)
+        Assert.Equal(mkZ, App.Active().Tp)
+        Assert.Contains("25", CStr(App.Main.MarkerList.Items(0)))
+
+        SetByDialog(App.Main.Pset_Y, "20m", "0")
+        Assert.Equal(1, ActiveMarker)
+        Assert.Equal(0.0, App.Active().Re, 6)
+        Assert.Equal(0.0, App.Active().Im, 6)
+
+        SetByDialog(App.Main.Pset_S11, "0.5", "90")
+        Assert.Equal(0.0, App.Active().Re, 6)
+        Assert.Equal(0.5, App.Active().Im, 6)
+        Assert.Equal(3, App.Main.MarkerList.Items.Count)
+    End Sub
+
+    ''' <summary>A cancelled dialog adds no marker and the program goes on.</summary>
+    <Fact>
+    Public Sub CancelledMarkerDialogAddsNothing()
+        App.OnDialog(Of SetMarker)(Sub(d)
+                                       d.Cansel_Button.PerformClick()
+                                   End Sub)
+        App.Click(App.Main.M_marker, App.Main.Pset_Z)
+        App.AllAnswered()
+        Assert.False(Mkr(0, 0).Check)
+        Assert.True(MkrSetSts.Clear)
+        SetByDialog(App.Main.Pset_Z, "50", "0")
+        Assert.True(Mkr(0, 0).Check)
+    End Sub
+
+    ''' <summary>A left click on the chart sets a marker there; moving shows the readout.</summary>
+    <Fact>
+    Public Sub MouseClickSetsMarkerAndMoveReadsOut()
+        App.MouseOnChart(MouseButtons.Left, 0.0, 0.5, move:=True)
+        Assert.Contains("j", App.Main.MouseMarker.Text)
+        App.OnDialog(Of SetMarker)(Sub(d) d.OK_button.PerformClick())
+        App.MouseOnChart(MouseButtons.Left, 0.0, 0.5)
+        App.AllAnswered()
+        Assert.True(App.Active().Check)
+        Assert.Equal(0.5, App.Active().Im, 2)
+        Assert.Equal(0.0, App.Active().Re, 2)
+    End Sub
+
+    ''' <summary>Edit changes the active marker in place; Delete removes it from the list.</summary>
+    <Fact>
+    Public Sub EditAndDeleteMarker()
+        SetByDialog(App.Main.Pset_Z, "50", "0")
+        SetByDialog(App.Main.Pset_Z, "100", "0")
+        App.OnMessage()
+        App.OnDialog(Of SetMarker)(Sub(d)
+                                       d.ZRe.Text = "150"
+                                       d.ZIm.Text = "0"
+                                       d.SET_Button.PerformClick()
+                                       d.OK_button.PerformClick()
+                                   End Sub)
+        App.Click(App.Main.M_marker, App.Main.Edit_Marker)
+        App.AllAnswered()
+        Assert.Equal(1, LastMarker)
+        Assert.Equal(0.5, App.Active().Re, 6)
+
+        App.OnMessage(DialogResult.OK)
+        App.Click(App.Main.M_marker, App.Main.EraseMarker)
+        App.AllAnswered()
+        Assert.Equal(0, LastMarker)
+        Assert.Equal(1, App.Main.MarkerList.Items.Count)
+    End Sub
+
+    ''' <summary>Choosing a line of the marker list makes that marker active; the frequency list likewise.</summary>
+    <Fact>
+    Public Sub ListsChooseActiveMarkerAndFrequency()
+        App.NewCalculation(Sub(d)
+                               d.FrqSweepMode.Checked = True
+                               App.Type(d.StaFrq, "1G")
+                               App.Type(d.StpFrq, "2G")
+                               App.Type(d.PointFrq, "3")
+                           End Sub)
+        Assert.Equal(3, Sys.Point)
+        App.OnDialog(Of SetMarker)(Sub(d)
+                                       Dim values = {"50", "100", "25"}
+                                       For i = 0 To 2
+                                           d.frequency.ClearSelected()
+                                           d.frequency.SetSelected(i, True)
+                                           d.ZRe.Text = values(i)
+                                           d.ZIm.Text = "0"
+                                           d.SET_Button.PerformClick()
+                                       Next
+                                       d.OK_button.PerformClick()
+                                   End Sub)
+        App.Click(App.Main.M_marker, App.Main.Pset_Z)
+        App.AllAnswered()
+        Assert.Equal(1.0 / 3, Mkr(1, 0).Re, 6)
+        Assert.Equal(-1.0 / 3, Mkr(2, 0).Re, 6)
+        App.OnDialog(Of SetMarker)(Sub(d)
+                                       d.ZRe.Text = "50"
+                                       d.ZIm.Text = "50"
+                                       d.SET_Button.PerformClick()
+                                       d.OK_button.PerformClick()
+                                   End Sub)
+        App.Click(App.Main.M_marker, App.Main.Pset_Z)
+        App.AllAnswered()
+        Assert.Equal(1, ActiveMarker)
+        App.Ui(Sub() App.Main.MarkerList.SelectedIndex = 0)
+        Assert.Equal(0, ActiveMarker)
+        App.Ui(Sub() App.Main.frequency.SelectedIndex = 2)
+        Assert.Equal(2, Active_frq)
+        Assert.Equal(2000000000.0, Mr_Smith_common.frequency(2))
+    End Sub
+End Class
