@@ -57,7 +57,8 @@ Partial Friend Class Mr_Smith
 
         On Error GoTo Error_Handler
 
-        Application.DoEvents()
+        ' No DoEvents before the read: under Mono, called from Timer3, it can wait for the next
+        ' window event and stop the program; Mono's clipboard handles its own events.
         Dim Data = Clipboard.GetDataObject()
 
         result = False

@@ -656,26 +656,14 @@ L1:
         MainWindow.Refresh()
     End Sub
 
-    ''' <summary>
-    ''' Shared by the Timer3 of every window: under Mono the DoEvents of the clipboard check starts
-    ''' the next tick inside this one, and a clipboard read inside another read never ends.
-    ''' </summary>
-    Private Shared Timer3Busy As Boolean
-
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
         Dim mc As New Mr_Smith_common
-        If Timer3Busy Then Exit Sub
-        Timer3Busy = True
-        Try
-            MainWindow.Image = SmithChart
-            ' Runs on every tick so that menu enable states follow the clipboard contents.
-            CheckClipboard()
-            mc.InitMainMenuEnable()
-            EnableMainMenu()
-            EnableContextMenu()
-        Finally
-            Timer3Busy = False
-        End Try
+        MainWindow.Image = SmithChart
+        ' Runs on every tick so that menu enable states follow the clipboard contents.
+        CheckClipboard()
+        mc.InitMainMenuEnable()
+        EnableMainMenu()
+        EnableContextMenu()
     End Sub
 
     Private Sub CopyChartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyChartToolStripMenuItem.Click

@@ -15,6 +15,10 @@ Public Module App
     Private ReadOnly Failures As New List(Of Exception)
 
     Private Started As Boolean
+    ''' <summary>What the main window showed right after the start.</summary>
+    Friend StartChart As Bitmap
+    Friend StartEnabled As Boolean
+    Friend StartZo As COMPLEX
 
     Friend Sub Start()
         If Started Then
@@ -40,6 +44,11 @@ Public Module App
         Loop
         Assert.NotNull(Main)
         AllAnswered()
+        Ui(Sub()
+               StartChart = New Bitmap(Main.MainWindow.Image)
+               StartEnabled = Main.Enabled
+               StartZo = Zo
+           End Sub)
     End Sub
 
     ''' <summary>Answers the next open window of type T with the action.</summary>

@@ -6,15 +6,14 @@ Public Class StartTests
     <Fact>
     Public Sub StartShowsChartAfterConditionDialog()
         App.Start()
-        Dim chart As Bitmap = Nothing
-        App.Ui(Sub() chart = New Bitmap(App.Main.MainWindow.Image))
+        Dim chart = App.StartChart
         Dim colours As New HashSet(Of Integer)
         For x = 0 To chart.Width - 1
             colours.Add(chart.GetPixel(x, x * chart.Height \ chart.Width).ToArgb())
         Next
         Assert.True(colours.Count > 1)
-        Assert.True(App.Main.Enabled)
-        Assert.Equal(50.0, Zo.Re)
+        Assert.True(App.StartEnabled)
+        Assert.Equal(50.0, App.StartZo.Re)
         Assert.Contains("Mr", App.Main.Text)
     End Sub
 End Class
