@@ -53,8 +53,16 @@ Partial Friend Class Mr_Smith
         End If
     End Function
     '.....................Load Data from ClipBoard and Change Format dataStream to Text.............
+    ''' <summary>
+    ''' Under Mono a timer's tick can come inside a clipboard read, and a second read there spoils
+    ''' the first; while one read runs, another finds no data.
+    ''' </summary>
+    Private Shared ClipboardReading As Boolean
+
     Private Function GetDatFromClipBoard(ByRef result As Boolean) As String
 
+        If ClipboardReading Then Return ""
+        ClipboardReading = True
         On Error GoTo Error_Handler
 
         ' No DoEvents before the read: under Mono, called from Timer3, it can wait for the next
@@ -67,6 +75,7 @@ Partial Friend Class Mr_Smith
         If Not (Data Is Nothing) Then
             result = True
             Dim dataStream = Data.GetData(DataFormats.CommaSeparatedValue)
+            ClipboardReading = False
             If TypeOf dataStream Is MemoryStream Then
                 Dim CsvStream As MemoryStream = CType(dataStream, MemoryStream)
                 ' CSV placed as a stream is decoded with the system default ANSI code page.
@@ -75,6 +84,7 @@ Partial Friend Class Mr_Smith
                 Return (CType(dataStream, String))
             End If
         Else
+            ClipboardReading = False
             result = False
             Return ""
         End If
@@ -82,6 +92,7 @@ Partial Friend Class Mr_Smith
 ' Also reached when the CSV entry is neither a MemoryStream nor a String, so such clipboard data
 ' reports result False and an empty text.
 Error_Handler:
+        ClipboardReading = False
         result = False
         GetDatFromClipBoard = ""
         On Error GoTo 0

@@ -130,6 +130,11 @@ Public Module App
 
     ''' <summary>Runs the action on the program's thread; dialogs it opens are answered meanwhile.</summary>
     Friend Sub Ui(action As Action)
+        ' As a user does, wait until the main window is enabled again after the last dialog.
+        Dim ready = DateTime.Now.AddSeconds(3)
+        Do While Not Main.Enabled AndAlso DateTime.Now < ready
+            Thread.Sleep(20)
+        Loop
         Dim run = Main.BeginInvoke(action)
         Dim limit = DateTime.Now.AddSeconds(30)
         Do Until run.AsyncWaitHandle.WaitOne(300) OrElse DateTime.Now > limit
@@ -179,6 +184,9 @@ Public Module App
 
     ''' <summary>Presses a mouse button on the chart at the point of reflection coefficient re + j im.</summary>
     Friend Sub MouseOnChart(button As MouseButtons, re As Double, im As Double, Optional move As Boolean = False)
+        ' A move first, so that the chart's scale is the one in force.
+        Ui(Sub() GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                   .Invoke(Main.MainWindow, New Object() {New MouseEventArgs(MouseButtons.None, 0, 1, 1, 0)}))
         Ui(Sub()
                Dim x = CInt(MsCsr.Xo + re * MsCsr.radius)
                Dim y = CInt(MsCsr.Yo - im * MsCsr.radius)

@@ -1,0 +1,178 @@
+Imports System.IO
+
+''' <summary>
+''' The jobs behind the licence check. No key is made: each test sets Authenticated in its own call
+''' and puts it back at the end.
+''' </summary>
+Public Class LicensedTests
+    Implements IDisposable
+
+    Public Sub New()
+        App.Start()
+        App.NewCalculation()
+        Marker("25", "25")
+        Authentication.Authenticated = True
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Authentication.Authenticated = False
+    End Sub
+
+    Private Shared Sub Marker(re As String, im As String)
+        App.OnDialog(Of SetMarker)(Sub(d)
+                                       d.ZRe.Text = re
+                                       d.ZIm.Text = im
+                                       d.OK_button.PerformClick()
+                                   End Sub)
+        App.Click(App.Main.M_marker, App.Main.Pset_Z)
+        App.AllAnswered()
+    End Sub
+
+    Private Shared Sub PutCsv(text As String)
+        ReadClipboard(Function()
+                          Dim data As New DataObject()
+                          data.SetData(DataFormats.CommaSeparatedValue, New MemoryStream(System.Text.Encoding.Default.GetBytes(text)))
+                          data.SetData(DataFormats.Text, text)
+                          Clipboard.SetDataObject(data)
+                          Return 0
+                      End Function)
+    End Sub
+
+    ''' <summary>Reads the clipboard while no tick of the program reads it too.</summary>
+    Private Shared Function ReadClipboard(Of T)(read As Func(Of T)) As T
+        Dim flag = GetType(Mr_Smith).GetField("ClipboardReading", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim value As T = Nothing
+        App.Ui(Sub()
+                   flag.SetValue(Nothing, True)
+                   Try
+                       value = read()
+                   Finally
+                       flag.SetValue(Nothing, False)
+                   End Try
+               End Sub)
+        Return value
+    End Function
+
+    Private Shared Function ClipboardCsv() As String
+        Return ReadClipboard(Function()
+                                 Dim data = Clipboard.GetDataObject().GetData(DataFormats.CommaSeparatedValue)
+                                 Return If(TypeOf data Is MemoryStream, System.Text.Encoding.Default.GetString(DirectCast(data, MemoryStream).ToArray()), CStr(data))
+                             End Function)
+    End Function
+
+    <Fact>
+    Public Sub MenusAreDisabledWithoutLicence()
+        Authentication.Authenticated = False
+        App.Ui(Sub()
+                   App.Main.M_marker.PerformClick()
+                   App.Main.M_marker.HideDropDown()
+               End Sub)
+        Assert.False(App.Main.ImportMkrToolStripMenuItem.Enabled)
+        Assert.False(App.Main.CopyMarkerToolStripMenuItem.Enabled)
+        App.Ui(Sub()
+                   App.Main.M_tool.PerformClick()
+                   App.Main.M_tool.HideDropDown()
+               End Sub)
+        Assert.False(App.Main.Chart2ClipBoard.Enabled)
+    End Sub
+
+    ''' <summary>Copy Marker puts the marker on the clipboard; Paste Marker makes a new one from it.</summary>
+    <Fact>
+    Public Sub CopyAndPasteMarker()
+        App.Click(App.Main.M_marker, App.Main.CopyMarkerToolStripMenuItem)
+        Assert.StartsWith("frequency", ClipboardCsv())
+        App.Click(App.Main.M_marker, App.Main.MkrPasteMrSmith)
+        Assert.Equal(1, LastMarker)
+        Assert.Equal(-0.2, Mkr(0, 1).Re, 6)
+        Assert.Equal(0.4, Mkr(0, 1).Im, 6)
+    End Sub
+
+    ''' <summary>Rows of frequency and two values from the clipboard, read in each of the four formats.</summary>
+    <Fact>
+    Public Sub ImportMarkersFromClipboard()
+        PutCsv("1000000000,25,25" & vbCrLf)
+        App.Click(App.Main.M_marker, App.Main.MkrPasteRjX)
+        Assert.Equal(1, LastMarker)
+        Assert.Equal(-0.2, App.Active().Re, 6)
+        PutCsv("1000000000,0.02,0" & vbCrLf)
+        App.Click(App.Main.M_marker, App.Main.MkrPasteGjB)
+        Assert.Equal(0.0, App.Active().Re, 6)
+        PutCsv("1000000000,0.3,-0.4" & vbCrLf)
+        App.Click(App.Main.M_marker, App.Main.MkrPasteReIm)
+        Assert.Equal(-0.4, App.Active().Im, 6)
+        PutCsv("1000000000,0.5,90" & vbCrLf)
+        App.Click(App.Main.M_marker, App.Main.MkrPasteMagPhs)
+        Assert.Equal(4, LastMarker)
+        Assert.Equal(0.5, App.Active().Im, 6)
+        ' Two rows do not fit a single-frequency calculation: refused with the program's message.
+        PutCsv("1000000000,25,25" & vbCrLf & "2000000000,25,25" & vbCrLf)
+        App.OnMessage()
+        App.OnMessage()
+        App.Click(App.Main.M_marker, App.Main.MkrPasteRjX)
+        App.AllAnswered()
+        Assert.Equal(4, LastMarker)
+    End Sub
+
+    ''' <summary>
+    ''' Import from file adds the last marker of a calculation file saved under the same condition;
+    ''' one saved under another condition is refused with the program's message.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportMarkerFromCalculationFile()
+        Dim file = Path.Combine(Path.GetTempPath(), "MrSmithTests", "import.smt")
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        App.OnFile(App.Main.SaveFileDialog1, file)
+        App.Click(App.Main.M_program, App.Main.SaveMkrForFileAsNewName)
+        App.AllAnswered()
+        App.OnFile(App.Main.OpenFileDialog1, file)
+        App.Click(App.Main.M_marker, App.Main.FromFileToolStripMenuItem2)
+        App.AllAnswered()
+        Assert.Equal(1, LastMarker)
+        Assert.Equal(0.4, Mkr(0, 1).Im, 6)
+
+        App.NewCalculation(Sub(d) App.Type(d.CtrFrq, "2G"))
+        Marker("50", "0")
+        App.OnFile(App.Main.OpenFileDialog1, file)
+        App.OnMessage()
+        App.Click(App.Main.M_marker, App.Main.FromFileToolStripMenuItem2)
+        App.AllAnswered()
+        Assert.Equal(Msg.LoadMkrErrMsg4, App.Messages.Last())
+        Assert.Equal(0, LastMarker)
+    End Sub
+
+    ''' <summary>An impedance from the clipboard, connected in series and in parallel with the active marker.</summary>
+    <Fact>
+    Public Sub ConnectElementFromClipboard()
+        App.NewCalculation()
+        Marker("50", "0")
+        PutCsv("frequency,R0,X0" & vbCrLf & "1000000000,0,50" & vbCrLf)
+        App.Click(App.Main.M_Rotate, App.Main.SFromClipBoardToolStripMenuItem)
+        Assert.Equal(1, LastMarker)
+        Assert.Equal(0.2, App.Active().Re, 6)
+        Assert.Equal(0.4, App.Active().Im, 6)
+    End Sub
+
+    ''' <summary>
+    ''' Tools > Copy puts the markers and the operation codes on the clipboard. (Mono's clipboard
+    ''' under X keeps no image, so the chart copy cannot be read back here.)
+    ''' </summary>
+    <Fact>
+    Public Sub CopyMarkersAndOperations()
+        App.Click(App.Main.M_tool, App.Main.AllMarkers2ClipBoard)
+        Assert.Contains("25", ClipboardCsv())
+        App.Click(App.Main.M_tool, App.Main.ActiveMarker2Clipboard)
+        Assert.StartsWith("frequency", ClipboardCsv())
+        App.Click(App.Main.M_tool, App.Main.OperationCoads2ClipBoard)
+        Assert.Contains("New", ReadClipboard(Function() Clipboard.GetText()))
+    End Sub
+
+    ''' <summary>A right click near a marker makes it the active one.</summary>
+    <Fact>
+    Public Sub ClickNearMarkerMakesItActive()
+        Marker("50", "0")
+        Assert.Equal(1, ActiveMarker)
+        App.MouseOnChart(MouseButtons.Right, -0.2, 0.4)
+        Assert.Equal(0, ActiveMarker)
+    End Sub
+End Class
