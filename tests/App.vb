@@ -166,6 +166,9 @@ Public Module App
             Sub(d)
                 d.FrqSweepMode.Checked = False
                 Type(d.CtrFrq, "1G")
+                Type(d.ZoReal, "50")
+                Type(d.ZoImag, "0")
+                Type(d.Ep, "1")
                 If condition IsNot Nothing Then condition(d)
                 d.OK_button.PerformClick()
             End Sub)

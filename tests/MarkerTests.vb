@@ -125,4 +125,30 @@ Public Class MarkerTests
         Assert.Equal(2, Active_frq)
         Assert.Equal(2000000000.0, Mr_Smith_common.frequency(2))
     End Sub
+    ''' <summary>The Delete key erases the active marker after the question; Alt+M opens the Marker menu.</summary>
+    <Fact>
+    Public Sub KeysDeleteMarkerAndOpenMenus()
+        SetByDialog(App.Main.Pset_Z, "50", "0")
+        SetByDialog(App.Main.Pset_Z, "100", "0")
+        Dim press = Sub(key As Keys)
+                        For Each name In {"OnKeyDown", "OnKeyUp"}
+                            GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                                .Invoke(App.Main, New Object() {New KeyEventArgs(key)})
+                        Next
+                    End Sub
+        App.OnMessage(DialogResult.OK)
+        App.Ui(Sub() press(Keys.Delete))
+        App.AllAnswered()
+        Assert.Equal(0, LastMarker)
+        Dim opened = 0
+        Dim count As EventHandler = Sub(s, e) opened += 1
+        AddHandler App.Main.M_marker.Click, count
+        App.Ui(Sub()
+                   press(Keys.M Or Keys.Alt)
+                   press(Keys.M)
+                   App.Main.M_marker.HideDropDown()
+               End Sub)
+        RemoveHandler App.Main.M_marker.Click, count
+        Assert.Equal(1, opened)
+    End Sub
 End Class
