@@ -176,6 +176,17 @@ Public Module App
         AllAnswered()
     End Sub
 
+    ''' <summary>A marker typed into the dialog of the Marker menu's item (R+jX by default).</summary>
+    Friend Sub TypeMarker(re As String, im As String, Optional item As ToolStripMenuItem = Nothing)
+        OnDialog(Of SetMarker)(Sub(d)
+                                   d.ZRe.Text = re
+                                   d.ZIm.Text = im
+                                   d.OK_button.PerformClick()
+                               End Sub)
+        Click(Main.M_marker, If(item, Main.Pset_Z))
+        AllAnswered()
+    End Sub
+
     ''' <summary>Opens the menu as a user does (its items are enabled there), then clicks the item.</summary>
     Friend Sub Click(menu As ToolStripMenuItem, item As ToolStripItem)
         Ui(Sub()

@@ -2,13 +2,7 @@ Public Class ChartTests
     Public Sub New()
         App.Start()
         App.NewCalculation()
-        App.OnDialog(Of SetMarker)(Sub(d)
-                                       d.ZRe.Text = "100"
-                                       d.ZIm.Text = "100"
-                                       d.OK_button.PerformClick()
-                                   End Sub)
-        App.Click(App.Main.M_marker, App.Main.Pset_Z)
-        App.AllAnswered()
+        App.TypeMarker("100", "100")
     End Sub
 
     ''' <summary>The chart drawn, as a copy taken on the program's thread.</summary>

@@ -3,13 +3,7 @@ Public Class ConnectTests
     Private Shared Sub StartAt(re As String, im As String)
         App.Start()
         App.NewCalculation()
-        App.OnDialog(Of SetMarker)(Sub(d)
-                                       d.ZRe.Text = re
-                                       d.ZIm.Text = im
-                                       d.OK_button.PerformClick()
-                                   End Sub)
-        App.Click(App.Main.M_marker, App.Main.Pset_Z)
-        App.AllAnswered()
+        App.TypeMarker(re, im)
     End Sub
 
     Private Shared Sub Element(item As ToolStripMenuItem, value As String)

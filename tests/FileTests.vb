@@ -9,24 +9,14 @@ Public Class FileTests
         Directory.CreateDirectory(Folder)
     End Sub
 
-    Private Shared Sub Marker(re As String, im As String)
-        App.OnDialog(Of SetMarker)(Sub(d)
-                                       d.ZRe.Text = re
-                                       d.ZIm.Text = im
-                                       d.OK_button.PerformClick()
-                                   End Sub)
-        App.Click(App.Main.M_marker, App.Main.Pset_Z)
-        App.AllAnswered()
-    End Sub
-
     ''' <summary>
     ''' Save writes the markers and the SWR circle flags to a calculation file; New clears them; Open
     ''' brings the same markers, circles and active marker back.
     ''' </summary>
     <Fact>
     Public Sub SaveNewAndOpenCalculation()
-        Marker("25", "25")
-        Marker("100", "-50")
+        App.TypeMarker("25", "25")
+        App.TypeMarker("100", "-50")
         App.Click(App.Main.M_Circle, App.Main.CircleConstSWR)
         App.Ui(Sub() App.Main.MarkerList.SelectedIndex = 0)
         Dim file = Path.Combine(Folder, "two.smt")
@@ -90,7 +80,7 @@ Public Class FileTests
     Public Sub FrequencyTableFromFile()
         Dim file = Path.Combine(Folder, "mkr.csv")
         IO.File.WriteAllText(file, "3" & vbCrLf & "50,0" & vbCrLf & "1E9,50,0" & vbCrLf & "2E9,50,0" & vbCrLf & "4E9,50,0" & vbCrLf)
-        Marker("50", "0")
+        App.TypeMarker("50", "0")
         MkrSave = True
         App.OnFile(App.Main.OpenFileDialog1, file)
         App.Click(App.Main.M_program, App.Main.FrequencyTableToolStripMenuItem)

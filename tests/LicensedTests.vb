@@ -10,22 +10,12 @@ Public Class LicensedTests
     Public Sub New()
         App.Start()
         App.NewCalculation()
-        Marker("25", "25")
+        App.TypeMarker("25", "25")
         Authentication.Authenticated = True
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Authentication.Authenticated = False
-    End Sub
-
-    Private Shared Sub Marker(re As String, im As String)
-        App.OnDialog(Of SetMarker)(Sub(d)
-                                       d.ZRe.Text = re
-                                       d.ZIm.Text = im
-                                       d.OK_button.PerformClick()
-                                   End Sub)
-        App.Click(App.Main.M_marker, App.Main.Pset_Z)
-        App.AllAnswered()
     End Sub
 
     Private Shared Sub PutCsv(text As String)
@@ -132,7 +122,7 @@ Public Class LicensedTests
         Assert.Equal(0.4, Mkr(0, 1).Im, 6)
 
         App.NewCalculation(Sub(d) App.Type(d.CtrFrq, "2G"))
-        Marker("50", "0")
+        App.TypeMarker("50", "0")
         App.OnFile(App.Main.OpenFileDialog1, file)
         App.OnMessage()
         App.Click(App.Main.M_marker, App.Main.FromFileToolStripMenuItem2)
@@ -145,7 +135,7 @@ Public Class LicensedTests
     <Fact>
     Public Sub ConnectElementFromClipboard()
         App.NewCalculation()
-        Marker("50", "0")
+        App.TypeMarker("50", "0")
         PutCsv("frequency,R0,X0" & vbCrLf & "1000000000,0,50" & vbCrLf)
         App.Click(App.Main.M_Rotate, App.Main.SFromClipBoardToolStripMenuItem)
         Assert.Equal(1, LastMarker)
@@ -170,7 +160,7 @@ Public Class LicensedTests
     ''' <summary>A right click near a marker makes it the active one.</summary>
     <Fact>
     Public Sub ClickNearMarkerMakesItActive()
-        Marker("50", "0")
+        App.TypeMarker("50", "0")
         Assert.Equal(1, ActiveMarker)
         App.MouseOnChart(MouseButtons.Right, -0.2, 0.4)
         Assert.Equal(0, ActiveMarker)

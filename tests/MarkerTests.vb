@@ -4,31 +4,21 @@ Public Class MarkerTests
         App.NewCalculation()
     End Sub
 
-    Private Shared Sub SetByDialog(item As ToolStripMenuItem, re As String, im As String)
-        App.OnDialog(Of SetMarker)(Sub(d)
-                                       d.ZRe.Text = re
-                                       d.ZIm.Text = im
-                                       d.OK_button.PerformClick()
-                                   End Sub)
-        App.Click(App.Main.M_marker, item)
-        App.AllAnswered()
-    End Sub
-
     ''' <summary>25+j25 Ω at Z0 50 Ω is Γ = -0.2+j0.4; 20 mS is the centre; 0.5∠90° is j0.5.</summary>
     <Fact>
     Public Sub TypedMarkersLandAtTheirReflectionCoefficient()
-        SetByDialog(App.Main.Pset_Z, "25", "25")
+        App.TypeMarker("25", "25", App.Main.Pset_Z)
         Assert.Equal(-0.2, App.Active().Re, 6)
         Assert.Equal(0.4, App.Active().Im, 6)
         Assert.Equal(mkZ, App.Active().Tp)
         Assert.Contains("25", CStr(App.Main.MarkerList.Items(0)))
 
-        SetByDialog(App.Main.Pset_Y, "20m", "0")
+        App.TypeMarker("20m", "0", App.Main.Pset_Y)
         Assert.Equal(1, ActiveMarker)
         Assert.Equal(0.0, App.Active().Re, 6)
         Assert.Equal(0.0, App.Active().Im, 6)
 
-        SetByDialog(App.Main.Pset_S11, "0.5", "90")
+        App.TypeMarker("0.5", "90", App.Main.Pset_S11)
         Assert.Equal(0.0, App.Active().Re, 6)
         Assert.Equal(0.5, App.Active().Im, 6)
         Assert.Equal(3, App.Main.MarkerList.Items.Count)
@@ -44,7 +34,7 @@ Public Class MarkerTests
         App.AllAnswered()
         Assert.False(Mkr(0, 0).Check)
         Assert.True(MkrSetSts.Clear)
-        SetByDialog(App.Main.Pset_Z, "50", "0")
+        App.TypeMarker("50", "0", App.Main.Pset_Z)
         Assert.True(Mkr(0, 0).Check)
     End Sub
 
@@ -64,8 +54,8 @@ Public Class MarkerTests
     ''' <summary>Edit changes the active marker in place; Delete removes it from the list.</summary>
     <Fact>
     Public Sub EditAndDeleteMarker()
-        SetByDialog(App.Main.Pset_Z, "50", "0")
-        SetByDialog(App.Main.Pset_Z, "100", "0")
+        App.TypeMarker("50", "0", App.Main.Pset_Z)
+        App.TypeMarker("100", "0", App.Main.Pset_Z)
         App.OnMessage()
         App.OnDialog(Of SetMarker)(Sub(d)
                                        d.ZRe.Text = "150"
@@ -128,8 +118,8 @@ Public Class MarkerTests
     ''' <summary>The Delete key erases the active marker after the question; Alt+M opens the Marker menu.</summary>
     <Fact>
     Public Sub KeysDeleteMarkerAndOpenMenus()
-        SetByDialog(App.Main.Pset_Z, "50", "0")
-        SetByDialog(App.Main.Pset_Z, "100", "0")
+        App.TypeMarker("50", "0", App.Main.Pset_Z)
+        App.TypeMarker("100", "0", App.Main.Pset_Z)
         Dim press = Sub(key As Keys)
                         For Each name In {"OnKeyDown", "OnKeyUp"}
                             GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
