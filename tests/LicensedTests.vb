@@ -143,6 +143,27 @@ Public Class LicensedTests
         Assert.Equal(0.4, App.Active().Im, 6)
     End Sub
 
+    ''' <summary>An impedance from a calculation file (its last marker), connected in series.</summary>
+    <Fact>
+    Public Sub ConnectElementFromFile()
+        Dim file = Path.Combine(Path.GetTempPath(), "MrSmithTests", "element.smt")
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        App.NewCalculation()
+        App.TypeMarker("0", "50")
+        App.OnFile(App.Main.SaveFileDialog1, file)
+        App.Click(App.Main.M_program, App.Main.SaveMkrForFileAsNewName)
+        App.AllAnswered()
+        App.NewCalculation()
+        App.TypeMarker("50", "0")
+        App.OnFile(App.Main.OpenFileDialog1, file)
+        App.Click(App.Main.M_Rotate, App.Main.SFromFileToolStripMenuItem)
+        App.AllAnswered()
+        Assert.Equal(1, LastMarker)
+        Assert.Equal(0.2, App.Active().Re, 6)
+        Assert.Equal(0.4, App.Active().Im, 6)
+    End Sub
+
     ''' <summary>
     ''' Tools > Copy puts the markers and the operation codes on the clipboard. (Mono's clipboard
     ''' under X keeps no image, so the chart copy cannot be read back here.)

@@ -67,6 +67,20 @@ Public Class SettingsTests
         Assert.True(pages > 0)
     End Sub
 
+    ''' <summary>Page setup to landscape is what the next printed page uses.</summary>
+    <Fact>
+    Public Sub PageSetupLandscape()
+        Dim part = Function(name As String) GetType(PageSetupDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(App.Main.PageSetupDialog1)
+        App.OnDialog(Of Form)(Sub(d)
+                                  DirectCast(part("radio_landscape"), RadioButton).Checked = True
+                                  DirectCast(part("button_ok"), Button).PerformClick()
+                              End Sub)
+        App.Click(App.Main.M_program, App.Main.PageSetup)
+        App.AllAnswered()
+        Assert.True(App.Main.PrintDocument1.DefaultPageSettings.Landscape)
+        App.Ui(Sub() App.Main.PrintDocument1.DefaultPageSettings.Landscape = False)
+    End Sub
+
     ''' <summary>File > Print sends the chart and the marker list to the printer (.ci/run sets up a PDF printer).</summary>
     <Fact>
     Public Sub PrintToPrinter()
