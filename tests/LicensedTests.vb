@@ -165,11 +165,16 @@ Public Class LicensedTests
     End Sub
 
     ''' <summary>
-    ''' Tools > Copy puts the markers and the operation codes on the clipboard. (Mono's clipboard
-    ''' under X keeps no image, so the chart copy cannot be read back here.)
+    ''' Tools > Copy puts the chart, the markers and the operation codes on the clipboard. The chart
+    ''' is asked for as another program asks for it (xclip), since Mono gives no image back to itself.
     ''' </summary>
     <Fact>
-    Public Sub CopyMarkersAndOperations()
+    Public Sub CopyChartMarkersAndOperations()
+        App.Click(App.Main.M_tool, App.Main.Chart2ClipBoard)
+        Dim xclip = Process.Start(New ProcessStartInfo("xclip", "-selection clipboard -t TARGETS -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim targets = xclip.StandardOutput.ReadToEnd()
+        xclip.WaitForExit()
+        Assert.Contains("PIXMAP", targets)
         App.Click(App.Main.M_tool, App.Main.AllMarkers2ClipBoard)
         Assert.Contains("25", ClipboardCsv())
         App.Click(App.Main.M_tool, App.Main.ActiveMarker2Clipboard)
