@@ -210,17 +210,20 @@ Public Module App
            End Sub)
     End Sub
 
+    ''' <summary>Answers the next common dialog (file, print, page setup) with the action.</summary>
+    Friend Sub OnCommonDialog(answer As Action(Of Form))
+        SyncLock Pending
+            Pending.Add(Tuple.Create(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) f.GetType().Name = "DialogForm", answer))
+        End SyncLock
+    End Sub
+
     ''' <summary>Answers the next file dialog of the given kind with the path, as typed and confirmed.</summary>
     Friend Sub OnFile(dialog As FileDialog, path As String)
-        SyncLock Pending
-            Pending.Add(Tuple.Create(Of Func(Of Form, Boolean), Action(Of Form))(
-                Function(f) f.GetType().Name = "DialogForm",
-                Sub(f)
-                    Dim part = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
-                    DirectCast(part("fileNameComboBox"), ComboBox).Text = path
-                    DirectCast(part("openSaveButton"), Button).PerformClick()
-                End Sub))
-        End SyncLock
+        OnCommonDialog(Sub(f)
+                           Dim part = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+                           DirectCast(part("fileNameComboBox"), ComboBox).Text = path
+                           DirectCast(part("openSaveButton"), Button).PerformClick()
+                       End Sub)
     End Sub
 
     ''' <summary>Types the text into the box and leaves it, which runs the dialog's own check.</summary>

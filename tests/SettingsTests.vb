@@ -71,10 +71,10 @@ Public Class SettingsTests
     <Fact>
     Public Sub PageSetupLandscape()
         Dim part = Function(name As String) GetType(PageSetupDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(App.Main.PageSetupDialog1)
-        App.OnDialog(Of Form)(Sub(d)
-                                  DirectCast(part("radio_landscape"), RadioButton).Checked = True
-                                  DirectCast(part("button_ok"), Button).PerformClick()
-                              End Sub)
+        App.OnCommonDialog(Sub(d)
+                               DirectCast(part("radio_landscape"), RadioButton).Checked = True
+                               DirectCast(part("button_ok"), Button).PerformClick()
+                           End Sub)
         App.Click(App.Main.M_program, App.Main.PageSetup)
         App.AllAnswered()
         Assert.True(App.Main.PrintDocument1.DefaultPageSettings.Landscape)
@@ -87,7 +87,7 @@ Public Class SettingsTests
         Dim folder = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim before = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder).Length, 0)
         Dim print = DirectCast(GetType(PrintDialog).GetField("accept_button", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(App.Main.PrintDialog1), Button)
-        App.OnDialog(Of Form)(Sub(d) print.PerformClick())
+        App.OnCommonDialog(Sub(d) print.PerformClick())
         App.Click(App.Main.M_program, App.Main.HardCopy)
         App.AllAnswered()
         Dim limit = DateTime.Now.AddSeconds(30)
