@@ -170,6 +170,8 @@ Public Class LicensedTests
     ''' </summary>
     <Fact>
     Public Sub CopyChartMarkersAndOperations()
+        ' The Tools items follow the licence on the program's next refresh tick.
+        Threading.Thread.Sleep(500)
         App.Click(App.Main.M_tool, App.Main.Chart2ClipBoard)
         Dim xclip = Process.Start(New ProcessStartInfo("xclip", "-selection clipboard -t TARGETS -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim targets = xclip.StandardOutput.ReadToEnd()
