@@ -88,12 +88,13 @@ Public Module App
             .Invoke(Nothing, New Object() {If(Main Is Nothing, Application.OpenForms(0).Handle, MainHandle), empty, IntPtr.Zero, IntPtr.Zero})
     End Sub
 
-    ''' <summary>A window is answered a few ticks after it was first seen, once it is up and waiting.</summary>
+    ''' <summary>The windows open at the last tick, for the message of a test that timed out.</summary>
     Private OpenNow As String = ""
     Private MainHandle As IntPtr
 
+    ''' <summary>A window is answered a few ticks after it was first seen, once it is up and waiting.</summary>
     Private Sub Answer(sender As Object, e As EventArgs)
-        OpenNow = String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Visible & ":" & f.Modal)) & $" pending {Pending.Count} at {DateTime.Now:HH:mm:ss.fff}" 
+        OpenNow = String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Text))
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If Main Is Nothing AndAlso TypeOf f Is Mr_Smith AndAlso Scrn.Init AndAlso f.Visible _
                 AndAlso Not DirectCast(f, Mr_Smith).Timer1.Enabled Then
