@@ -281,6 +281,7 @@ Partial Class Mr_Smith
         ' place. CircleTableInitialise runs only after the dialog closes.
         frmSetCondition.ShowDialog()
         Call Cm.CircleTableInitialise()
+        InitChart()
         Me.Text = Sys.Title + " [" + Msg.TitleNew + "]"  ' "[New Setting]"
         Markers.Visible = False
         MarkerType.Visible = False

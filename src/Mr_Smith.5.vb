@@ -1,4 +1,4 @@
-Imports Mr_Smith_ver4.Mr_Smith_common
+﻿Imports Mr_Smith_ver4.Mr_Smith_common
 
 Partial Friend Class Mr_Smith
     Inherits System.Windows.Forms.Form
@@ -627,20 +627,20 @@ Partial Friend Class Mr_Smith
 
     End Sub
     ''' <summary>
-    ''' The radius is half the shorter side times SmithChartR, so the whole circle fits. Both MsCsr
-    ''' and Scale choose the side from SmithChart's proportions. For example, an 800x600 SmithChart
-    ''' gives Scale.radius = 300*SmithChartR.
+    ''' The radius is half the shorter side times SmithChartR, so the whole circle fits. MsCsr takes
+    ''' MainWindow's shorter side, as the zoomed picture fits the chart to it; Scale takes the side
+    ''' that SmithChart's proportions choose. For example, an 800x600 SmithChart gives
+    ''' Scale.radius = 300*SmithChartR.
     ''' </summary>
     Private Sub SetScaleValue()
         MsCsr.Xo = MainWindow.Width / 2
         MsCsr.Yo = MainWindow.Height / 2
         Mr_Smith_common.Scale.Xo = SmithChart.Width / 2
         Mr_Smith_common.Scale.Yo = SmithChart.Height / 2
+        MsCsr.radius = Math.Min(MainWindow.Width, MainWindow.Height) / 2 * SmithChartR
         If (SmithChart.Height <= SmithChart.Width) Then
-            MsCsr.radius = MainWindow.Height / 2 * SmithChartR
             Mr_Smith_common.Scale.radius = SmithChart.Height / 2 * SmithChartR
         Else
-            MsCsr.radius = MainWindow.Width / 2 * SmithChartR
             Mr_Smith_common.Scale.radius = SmithChart.Width / 2 * SmithChartR
         End If
     End Sub

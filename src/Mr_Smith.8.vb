@@ -183,7 +183,7 @@ Partial Class Mr_Smith
         Dim rota As New Rotation
         ' FragR stays set for the whole connect and is cleared at the end.
         ParamRotate.FragR = True
-        ParamRotate.Marker = LastMarker
+        ParamRotate.Marker = ActiveMarker
         Dim MaxIndex As Integer = TempHeader.LastMkr
         ' The loaded values are staged in Rotation.Tmp before the marker index moves. The rotation
         ' below reads them from ParamRotate.
@@ -269,7 +269,7 @@ Partial Class Mr_Smith
         Dim idx As Integer
         Dim fst As Boolean
         ParamRotate.FragR = True
-        ParamRotate.Marker = LastMarker
+        ParamRotate.Marker = ActiveMarker
         Dim localLastMrk As Integer = NewMarker.LastMkr
         Dim Freq, Resistance, Reactance As Double
         Dim Mkre, Mkim As Double

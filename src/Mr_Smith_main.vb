@@ -443,8 +443,9 @@ PrnErr:
                     End Select
 
                 Next i
-                ' LastCursor now counts only the kept records, and is -1 when none were kept.
-                cmn.LastCursor = cnt15
+                ' LastCursor now counts only the kept records; with none kept it is 0, and slot 0
+                ' stays at NOP as the ReDim above left it.
+                cmn.LastCursor = Math.Max(cnt15, 0)
                 If TableCheck = True Then
                     Input(1, cmn.LastCsrTable)
                     For j = 0 To cmn.LastCsrTable

@@ -495,10 +495,9 @@ Friend Class Plot_Graph
       Dim xx2 As Double = Zstart.Re
       Dim yy2 As Double = Zstart.Im
       L = 0
-      ' L starts at DL and the loop runs Dstep+1 times, so Zstop is returned for a length of
-      ' (Dstep+1)*Lextend/Dstep. For Lextend 0.5 and Dstep 100 that length is 0.505. With Lo False
-      ' nothing is drawn and only Zstop is computed.
-      For n = 0 To Dstep
+      ' L starts at DL and the loop runs Dstep times, so Zstop is returned for the length Lextend.
+      ' With Lo False nothing is drawn and only Zstop is computed.
+      For n = 1 To Dstep
          L += DL
          Call ZChart.ConnectLine(Zstart, Zline, L, frq, Zstop)
          If Lo = True Then

@@ -351,9 +351,10 @@ Public Class SetMarker
                     Mkrval = 0
                     MouseRe = MkrSetSts.MousePoint.Re
                     MouseIm = MkrSetSts.MousePoint.Im
-                    ' The mouse point is converted with GammatoZ, so the stored Re and Im come
-                    ' from that conversion; NewMkrTp only records the type.
+                    ' The mouse point is converted with GammatoZ, and on to admittance when
+                    ' NewMkrTp says admittance, so the stored Re and Im match the type.
                     Call common.GammatoZ(MouseRe, MouseIm, Re, Im)
+                    If NewMkrTp = 1 Then Call common.YtoZ(Re, Im, Re, Im)
                 Case 101
                     NewMkrTp = 0
                     Mkrval = 0
@@ -495,6 +496,7 @@ Public Class SetMarker
                     MouseRe = MkrSetSts.MousePoint.Re
                     MouseIm = MkrSetSts.MousePoint.Im
                     Call common.GammatoZ(MouseRe, MouseIm, Re, Im)
+                    If NewMkrTp = 1 Then Call common.YtoZ(Re, Im, Re, Im)
                 Case 101
                     NewMkrTp = 0
                     Mkrval = 0

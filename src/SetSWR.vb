@@ -76,10 +76,10 @@ Public Class SetSWR
                     End If
                 End If
             Case CONST_VOLTAGE
-                ' A Q of zero is accepted; only negatives are raised to 0.
-                If temp < 0 Then
+                ' A Q below 0.1, the smallest the scroll bar holds, is raised to 0.1.
+                If temp < 0.1 Then
                     Beep()
-                    temp = CDbl(0)
+                    temp = 0.1
                 End If
         End Select
 
@@ -131,9 +131,9 @@ Public Class SetSWR
                 End If
             Case CONST_VOLTAGE
                 ' Bug No14  2バイトスケール対応=I#  I%
-                If Value < 0 Then
+                If Value < 0.1 Then
                     Beep()
-                    Value = CDbl(0)
+                    Value = 0.1
                 End If
         End Select
         SWRValue.Text = util1.GMK(Value)

@@ -199,12 +199,15 @@ Public Module App
 
     ''' <summary>Presses a mouse button on the chart at the point of reflection coefficient re + j im.</summary>
     Friend Sub MouseOnChart(button As MouseButtons, re As Double, im As Double, Optional move As Boolean = False)
-        ' A move first, so that the chart's scale is the one in force.
+        ' A move first, as a user's pointer comes to the point before it clicks.
         Ui(Sub() GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                    .Invoke(Main.MainWindow, New Object() {New MouseEventArgs(MouseButtons.None, 0, 1, 1, 0)}))
         Ui(Sub()
-               Dim x = CInt(MsCsr.Xo + re * MsCsr.radius)
-               Dim y = CInt(MsCsr.Yo - im * MsCsr.radius)
+               ' Where the point is seen: the chart image, zoomed to fit the picture and centred in it.
+               Dim box = Main.MainWindow
+               Dim k = Math.Min(box.Width / Main.SmithChart.Width, box.Height / Main.SmithChart.Height)
+               Dim x = CInt((box.Width - Main.SmithChart.Width * k) / 2 + (Mr_Smith_common.Scale.Xo + re * Mr_Smith_common.Scale.radius) * k)
+               Dim y = CInt((box.Height - Main.SmithChart.Height * k) / 2 + (Mr_Smith_common.Scale.Yo - im * Mr_Smith_common.Scale.radius) * k)
                Dim name = If(move, "OnMouseMove", "OnMouseDown")
                GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                    .Invoke(Main.MainWindow, New Object() {New MouseEventArgs(button, 1, x, y, 0)})
@@ -218,10 +221,14 @@ Public Module App
         End SyncLock
     End Sub
 
-    ''' <summary>Answers the next file dialog of the given kind with the path, as typed and confirmed.</summary>
-    Friend Sub OnFile(dialog As FileDialog, path As String)
+    ''' <summary>
+    ''' Answers the next file dialog of the given kind with the path, as typed and confirmed, and the
+    ''' file type of that place in its list where one is given.
+    ''' </summary>
+    Friend Sub OnFile(dialog As FileDialog, path As String, Optional fileType As Integer = 0)
         OnCommonDialog(Sub(f)
                            Dim part = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+                           If fileType > 0 Then DirectCast(part("fileTypeComboBox"), ComboBox).SelectedIndex = fileType - 1
                            DirectCast(part("fileNameComboBox"), ComboBox).Text = path
                            DirectCast(part("openSaveButton"), Button).PerformClick()
                        End Sub)

@@ -76,7 +76,10 @@ Public Class ChartTests
         Assert.Equal(marker.Im, App.Active().Im)
     End Sub
 
-    ''' <summary>An SWR scale of 2 is the circle |Γ| = 1/3; a Q scale is kept; both erase.</summary>
+    ''' <summary>
+    ''' An SWR scale of 2 is the circle |Γ| = 1/3; a Q scale is kept, a Q below the scroll bar's
+    ''' least is raised to it; both erase.
+    ''' </summary>
     <Fact>
     Public Sub SwrAndQScalesDrawAndErase()
         Assert.False(Drawn(Chart(), 0, -1.0 / 3))
@@ -92,6 +95,8 @@ Public Class ChartTests
         Assert.True(Drawn(Chart(), 0, -1.0 / 3))
 
         App.OnDialog(Of SetSWR)(Sub(d)
+                                    App.Type(d.SWRValue, "-3")
+                                    Assert.Equal(0.1, New UTL1().KMG(d.SWRValue.Text), 6)
                                     d.SWRValue.Text = "1"
                                     d.SetButton.PerformClick()
                                     d.ExitButton.PerformClick()

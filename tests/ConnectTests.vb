@@ -68,8 +68,10 @@ Public Class ConnectTests
         App.Click(App.Main.M_Rotate, App.Main.Rotate_Line_W)
         App.AllAnswered()
         Assert.Equal(1, ActiveMarker)
-        Assert.Equal(1.0 / 3, App.Active().Re, 3)
-        Assert.Equal(0.0, App.Active().Im, 2)
+        Dim r, x As Double
+        Call New Mr_Smith_common().GammatoZ(App.Active().Re, App.Active().Im, r, x)
+        Assert.Equal(100.0, r, 3)
+        Assert.Equal(0.0, x, 3)
         Assert.Equal(opConnTL_l, App.Active().Operation)
     End Sub
 

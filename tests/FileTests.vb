@@ -46,6 +46,34 @@ Public Class FileTests
     End Sub
 
     ''' <summary>
+    ''' Save as in the Ver3 file type, kept in the version question, and Save of the file opened
+    ''' again: each time the calculation opens again.
+    ''' </summary>
+    <Fact>
+    Public Sub Ver3CalculationSavedAgain()
+        App.TypeMarker("30", "40")
+        App.TypeMarker("80", "0")
+        Dim file = Path.Combine(Folder, "ver3.smt")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        For Each item In {App.Main.SaveMkrForFileAsNewName, App.Main.SaveMkrForFile}
+            If item Is App.Main.SaveMkrForFileAsNewName Then App.OnFile(App.Main.SaveFileDialog1, file, fileType:=2)
+            App.OnDialog(Of Form_SmtVersion)(Sub(d)
+                                                 d.SmtVer3.Checked = True
+                                                 d.OKbutton.PerformClick()
+                                             End Sub)
+            App.Click(App.Main.M_program, item)
+            App.AllAnswered()
+            App.NewCalculation()
+            App.OnFile(App.Main.OpenFileDialog1, file)
+            App.Click(App.Main.M_program, App.Main.LoadMkrListFromFile)
+            App.AllAnswered()
+            Assert.Equal(3, SmtVersion)
+            Assert.Equal(1, LastMarker)
+            Assert.Equal(30.0 / 130, Mkr(0, 1).Re, 6)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Marker files hold the point count, Z0, then frequency and two values a point: read as
     ''' Mag/Phase, Re+Im or R+jX. A file that is not one is refused with the program's message.
     ''' </summary>

@@ -131,19 +131,21 @@ Public Class LicensedTests
         Assert.Equal(0, LastMarker)
     End Sub
 
-    ''' <summary>An impedance from the clipboard, connected in series and in parallel with the active marker.</summary>
+    ''' <summary>An impedance from the clipboard, connected in series with the active marker, not the last one.</summary>
     <Fact>
     Public Sub ConnectElementFromClipboard()
         App.NewCalculation()
         App.TypeMarker("50", "0")
+        App.TypeMarker("100", "0")
+        App.Ui(Sub() App.Main.MarkerList.SelectedIndex = 0)
         PutCsv("frequency,R0,X0" & vbCrLf & "1000000000,0,50" & vbCrLf)
         App.Click(App.Main.M_Rotate, App.Main.SFromClipBoardToolStripMenuItem)
-        Assert.Equal(1, LastMarker)
+        Assert.Equal(2, LastMarker)
         Assert.Equal(0.2, App.Active().Re, 6)
         Assert.Equal(0.4, App.Active().Im, 6)
     End Sub
 
-    ''' <summary>An impedance from a calculation file (its last marker), connected in series.</summary>
+    ''' <summary>An impedance from a calculation file (its last marker), connected in series with the active marker.</summary>
     <Fact>
     Public Sub ConnectElementFromFile()
         Dim file = Path.Combine(Path.GetTempPath(), "MrSmithTests", "element.smt")
@@ -156,10 +158,12 @@ Public Class LicensedTests
         App.AllAnswered()
         App.NewCalculation()
         App.TypeMarker("50", "0")
+        App.TypeMarker("100", "0")
+        App.Ui(Sub() App.Main.MarkerList.SelectedIndex = 0)
         App.OnFile(App.Main.OpenFileDialog1, file)
         App.Click(App.Main.M_Rotate, App.Main.SFromFileToolStripMenuItem)
         App.AllAnswered()
-        Assert.Equal(1, LastMarker)
+        Assert.Equal(2, LastMarker)
         Assert.Equal(0.2, App.Active().Re, 6)
         Assert.Equal(0.4, App.Active().Im, 6)
     End Sub

@@ -38,17 +38,36 @@ Public Class MarkerTests
         Assert.True(Mkr(0, 0).Check)
     End Sub
 
-    ''' <summary>A left click on the chart sets a marker there; moving shows the readout.</summary>
+    ''' <summary>
+    ''' Moving shows the readout of the point under the mouse; a left click sets a marker there, an
+    ''' admittance on the admittance chart. The window is made tall, so the chart area is taller
+    ''' than wide.
+    ''' </summary>
     <Fact>
     Public Sub MouseClickSetsMarkerAndMoveReadsOut()
-        App.MouseOnChart(MouseButtons.Left, 0.0, 0.5, move:=True)
-        Assert.Contains("j", App.Main.MouseMarker.Text)
+        Dim size = App.Main.Size
+        App.Ui(Sub() App.Main.Size = New Size(size.Width, size.Width))
+        Assert.True(App.Main.MainWindow.Height > App.Main.MainWindow.Width)
+        App.MouseOnChart(MouseButtons.Left, 0.5, 0.0, move:=True)
+        Dim ohms = New UTL1().KMG(App.Main.MouseMarker.Text.Trim().Split(" "c)(0))
+        Assert.InRange(ohms, 147.0, 153.0)
         App.OnDialog(Of SetMarker)(Sub(d) d.OK_button.PerformClick())
         App.MouseOnChart(MouseButtons.Left, 0.0, 0.5)
         App.AllAnswered()
         Assert.True(App.Active().Check)
         Assert.Equal(0.5, App.Active().Im, 2)
         Assert.Equal(0.0, App.Active().Re, 2)
+
+        App.Click(App.Main.M_option, App.Main.Y_chart)
+        App.OnDialog(Of SetMarker)(Sub(d) d.OK_button.PerformClick())
+        App.MouseOnChart(MouseButtons.Left, 0.0, 0.0)
+        App.AllAnswered()
+        App.Click(App.Main.M_option, App.Main.Z_chart)
+        App.Ui(Sub() App.Main.Size = size)
+        Assert.Equal(1, ActiveMarker)
+        Assert.Equal(mkY, App.Active().Tp)
+        Assert.Equal(0.0, App.Active().Re, 2)
+        Assert.Equal(0.0, App.Active().Im, 2)
     End Sub
 
     ''' <summary>Edit changes the active marker in place; Delete removes it from the list.</summary>

@@ -33,9 +33,19 @@ Public Class SettingsTests
         Assert.Equal(11, App.Main.frequency.Items.Count)
     End Sub
 
-    ''' <summary>Optional setting changes the chart radius; Default setting puts it back.</summary>
+    ''' <summary>
+    ''' Optional setting changes the chart radius; Default setting puts it back, with the default
+    ''' condition shown in the panel.
+    ''' </summary>
     <Fact>
     Public Sub OptionalAndDefaultSetting()
+        App.NewCalculation(Sub(d)
+                               d.FrqSweepMode.Checked = True
+                               App.Type(d.StaFrq, "500M")
+                               App.Type(d.StpFrq, "1.5G")
+                               App.Type(d.PointFrq, "11")
+                               App.Type(d.ZoReal, "75")
+                           End Sub)
         Dim radius = Mr_Smith_common.Scale.radius
         App.OnDialog(Of Form_ColorSet)(Sub(d)
                                            App.Type(d.RadiusOfSmith, "0.5")
@@ -52,6 +62,9 @@ Public Class SettingsTests
         App.Click(App.Main.M_tool, App.Main.DefoultSettingToolStripMenuItem)
         App.AllAnswered()
         Assert.Equal(0.9, SmithChartR)
+        Assert.StartsWith("50 ", App.Main.Zo.Text)
+        Assert.Equal(1, App.Main.frequency.Items.Count)
+        App.Ui(Sub() App.Main.frequency.SelectedIndex = 0)
     End Sub
 
     ''' <summary>Print preview runs the page drawing of the chart and the marker list.</summary>
