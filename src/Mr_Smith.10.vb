@@ -2,6 +2,7 @@ Imports Mr_Smith_ver4.Mr_Smith_common
 
 Partial Class Mr_Smith
     Inherits System.Windows.Forms.Form
+    Implements IMessageFilter
 
     ''' <summary>
     ''' Parallel L (mode 12) opens here and in ParallelLToolStripMenuItem_Click with the same steps.
@@ -207,6 +208,19 @@ Partial Class Mr_Smith
         Timer1.Enabled = True
 
     End Sub
+
+    ''' <summary>
+    ''' Mono sends the wheel to the focused control, or to no window when none has the focus, never
+    ''' to the chart under the pointer. A wheel over the chart that is meant for another window is
+    ''' taken here by the chart's handler; the chart's own wheel, as Windows sends it, goes its way.
+    ''' </summary>
+    Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        If m.Msg <> &H20A OrElse Not Enabled OrElse m.HWnd = MainWindow.Handle OrElse m.HWnd = MainWindowPanel.Handle _
+            OrElse Not MainWindowPanel.RectangleToScreen(MainWindowPanel.ClientRectangle).Contains(MousePosition) Then Return False
+        ' The delta is the signed high word of WParam: 120 a notch up, -120 a notch down.
+        MainWindowPanel_MouseWheel(MainWindowPanel, New MouseEventArgs(MouseButtons.None, 0, 0, 0, CInt((m.WParam.ToInt64() >> 16 And &HFFFF) Xor &H8000) - &H8000))
+        Return True
+    End Function
 
     ''' <summary>
     ''' Full picture sets Mag to 0, the lowest zoom the other handlers allow.

@@ -379,6 +379,7 @@ Partial Class Mr_Smith
 
         ' The timer starts only after the layout and the first chart state are in place.
         Timer1.Enabled = True
+        Application.AddMessageFilter(Me)
     End Sub
     ''' <summary>
     ''' Lays the chart out on the left and a 198-pixel control column on the right. Example: client

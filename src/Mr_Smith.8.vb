@@ -668,10 +668,9 @@ L1:
 
     Private Sub CopyChartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyChartToolStripMenuItem.Click
         ' The clipboard gets a separate copy of the chart bitmap, so SmithChart can go on being
-        ' redrawn.
+        ' redrawn. The copy is not disposed, as Mono reads it only when another program asks.
         Dim CpyChart As New Bitmap(SmithChart)
         Clipboard.SetImage(CpyChart)
-        CpyChart.Dispose()
     End Sub
 
     Private Sub ImpedanceChartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImpedanceChartToolStripMenuItem.Click

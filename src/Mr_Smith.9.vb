@@ -242,8 +242,13 @@ L0:
     ''' </summary>
     Private Sub PrintPreview_Click_1(sender As Object, e As EventArgs) Handles PrintPreview.Click
         On Error GoTo L0
+        ' Mono's preview leaves its controller in the document, and its print dialog one with a
+        ' status window: each dialog starts from the document's own controller and gives it back.
+        Dim Controller = PrintDocument1.PrintController
         PrintPreviewDialog1.Document = PrintDocument1
+        PrintPreviewDialog1.PrintPreviewControl.InvalidatePreview()
         PrintPreviewDialog1.ShowDialog()
+        PrintDocument1.PrintController = Controller
         Exit Sub
 L0:
         PerrMsg(Msg.PrinterErr)
@@ -251,10 +256,12 @@ L0:
     End Sub
 
     Private Sub HardCopy_Click_1(sender As Object, e As EventArgs) Handles HardCopy.Click
+        Dim Controller = PrintDocument1.PrintController
         PrintDialog1.Document = PrintDocument1
         If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             PrintDocument1.Print()
         End If
+        PrintDocument1.PrintController = Controller
 
     End Sub
 
@@ -835,14 +842,13 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' The clipboard gets a copy, so SmithChart stays with the form for later drawing. SetImage
-    ''' puts the data on the system clipboard, which lets the copy be disposed straight away.
+    ''' The clipboard gets a copy, so SmithChart stays with the form for later drawing. The copy is
+    ''' not disposed: Mono reads it only when another program asks the clipboard for it.
     ''' </summary>
     Private Sub Chart2ClipBoard_Click_1(sender As Object, e As EventArgs) Handles Chart2ClipBoard.Click
         Dim oBitmap As New Bitmap(SmithChart)
 
         Clipboard.SetImage(oBitmap)
-        oBitmap.Dispose()
     End Sub
 
     Private Sub AllMarkers2ClipBoard_Click_1(sender As Object, e As EventArgs) Handles AllMarkers2ClipBoard.Click

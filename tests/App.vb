@@ -222,13 +222,13 @@ Public Module App
     End Sub
 
     ''' <summary>
-    ''' Answers the next file dialog of the given kind with the path, as typed and confirmed, and the
-    ''' file type of that place in its list where one is given.
+    ''' Answers the next file dialog of the given kind with the path, as typed and confirmed, in the
+    ''' file type of that place in its list (the first unless another is given).
     ''' </summary>
-    Friend Sub OnFile(dialog As FileDialog, path As String, Optional fileType As Integer = 0)
+    Friend Sub OnFile(dialog As FileDialog, path As String, Optional fileType As Integer = 1)
         OnCommonDialog(Sub(f)
                            Dim part = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
-                           If fileType > 0 Then DirectCast(part("fileTypeComboBox"), ComboBox).SelectedIndex = fileType - 1
+                           DirectCast(part("fileTypeComboBox"), ComboBox).SelectedIndex = fileType - 1
                            DirectCast(part("fileNameComboBox"), ComboBox).Text = path
                            DirectCast(part("openSaveButton"), Button).PerformClick()
                        End Sub)
@@ -244,6 +244,14 @@ Public Module App
     ''' <summary>The active marker at the active frequency as a reflection coefficient.</summary>
     Friend Function Active() As Marker
         Return Mkr(Active_frq, ActiveMarker)
+    End Function
+
+    ''' <summary>Runs a program of the desktop (xdotool, xclip) to its end and returns what it printed.</summary>
+    Friend Function Tool(name As String, arguments As String) As String
+        Dim run = Process.Start(New ProcessStartInfo(name, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim output = run.StandardOutput.ReadToEnd()
+        run.WaitForExit()
+        Return output.Trim()
     End Function
 
     ''' <summary>Asserts that every dialog and message box expected was answered.</summary>

@@ -116,7 +116,10 @@ Public Class ChartTests
         Assert.Equal(CONST_VOLTAGE, CsrRec(0).Operation)
     End Sub
 
-    ''' <summary>Zoom in, out and fit, and the mouse wheel, change the size the chart is drawn at.</summary>
+    ''' <summary>
+    ''' Zoom in, out and fit, and the mouse wheel over the chart, sent through X as a user's is,
+    ''' change the size the chart is drawn at, one step a notch.
+    ''' </summary>
     <Fact>
     Public Sub ZoomAndWheel()
         Dim width = App.Main.MainWindow.Width
@@ -125,9 +128,18 @@ Public Class ChartTests
         Assert.True(App.Main.MainWindow.Width > width)
         App.Ui(Sub() App.Main.DnToolStripMenuItem.PerformClick())
         Assert.Equal(0, Mag)
-        App.Ui(Sub() GetType(Control).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                   .Invoke(App.Main.MainWindowPanel, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 10, 240)}))
-        Assert.Equal(2, Mag)
+        Dim chart As Point
+        App.Ui(Sub() chart = App.Main.MainWindowPanel.PointToScreen(New Point(App.Main.MainWindowPanel.Width \ 2, App.Main.MainWindowPanel.Height \ 2)))
+        For Each notch In {"4", "4", "5"}
+            Dim before = Mag
+            App.Tool("xdotool", $"mousemove {chart.X} {chart.Y} click {notch}")
+            Dim limit = DateTime.Now.AddSeconds(5)
+            Do While Mag = before AndAlso DateTime.Now < limit
+                Threading.Thread.Sleep(100)
+            Loop
+            App.Ui(Sub() Return)
+        Next
+        Assert.Equal(1, Mag)
         App.Ui(Sub() App.Main.FullPictureToolStripMenuItem.PerformClick())
         Assert.Equal(0, Mag)
         Assert.Equal(width, App.Main.MainWindow.Width)

@@ -6,10 +6,7 @@ Imports System.IO
 ''' </summary>
 Public Class ExitTests
     Private Shared Function Xdotool(arguments As String) As String
-        Dim run = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim output = run.StandardOutput.ReadToEnd()
-        run.WaitForExit()
-        Return output.Trim()
+        Return App.Tool("xdotool", arguments)
     End Function
 
     Private Shared Function WaitWindow(title As String) As String

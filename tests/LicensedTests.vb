@@ -170,17 +170,16 @@ Public Class LicensedTests
 
     ''' <summary>
     ''' Tools > Copy puts the chart, the markers and the operation codes on the clipboard. The chart
-    ''' is asked for as another program asks for it (xclip), since Mono gives no image back to itself.
+    ''' is asked for as another program asks for it (xclip), since Mono gives no image back to itself,
+    ''' and the program goes on after.
     ''' </summary>
     <Fact>
     Public Sub CopyChartMarkersAndOperations()
         ' The Tools items follow the licence on the program's next refresh tick.
         Threading.Thread.Sleep(500)
         App.Click(App.Main.M_tool, App.Main.Chart2ClipBoard)
-        Dim xclip = Process.Start(New ProcessStartInfo("xclip", "-selection clipboard -t TARGETS -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim targets = xclip.StandardOutput.ReadToEnd()
-        xclip.WaitForExit()
-        Assert.Contains("PIXMAP", targets)
+        Assert.Contains("BITMAP", App.Tool("xclip", "-selection clipboard -t TARGETS -o"))
+        Assert.NotEqual("", App.Tool("xclip", "-selection clipboard -t BITMAP -o"))
         App.Click(App.Main.M_tool, App.Main.AllMarkers2ClipBoard)
         Assert.Contains("25", ClipboardCsv())
         App.Click(App.Main.M_tool, App.Main.ActiveMarker2Clipboard)

@@ -67,19 +67,6 @@ Public Class SettingsTests
         App.Ui(Sub() App.Main.frequency.SelectedIndex = 0)
     End Sub
 
-    ''' <summary>Print preview runs the page drawing of the chart and the marker list.</summary>
-    <Fact>
-    Public Sub PrintPreviewDrawsPages()
-        Dim pages = 0
-        Dim count As Printing.PrintPageEventHandler = Sub(s, e) pages += 1
-        AddHandler App.Main.PrintDocument1.PrintPage, count
-        App.OnDialog(Of PrintPreviewDialog)(Sub(d) d.Close())
-        App.Click(App.Main.M_program, App.Main.PrintPreview)
-        App.AllAnswered()
-        RemoveHandler App.Main.PrintDocument1.PrintPage, count
-        Assert.True(pages > 0)
-    End Sub
-
     ''' <summary>Page setup to landscape is what the next printed page uses.</summary>
     <Fact>
     Public Sub PageSetupLandscape()
@@ -94,9 +81,21 @@ Public Class SettingsTests
         App.Ui(Sub() App.Main.PrintDocument1.DefaultPageSettings.Landscape = False)
     End Sub
 
-    ''' <summary>File > Print sends the chart and the marker list to the printer (.ci/run sets up a PDF printer).</summary>
+    ''' <summary>
+    ''' File > Print preview draws the chart and the marker list, then File > Print in the same run
+    ''' sends them to the printer (.ci/run sets up a PDF printer).
+    ''' </summary>
     <Fact>
-    Public Sub PrintToPrinter()
+    Public Sub PreviewThenPrintToPrinter()
+        Dim pages = 0
+        Dim count As Printing.PrintPageEventHandler = Sub(s, e) pages += 1
+        AddHandler App.Main.PrintDocument1.PrintPage, count
+        App.OnDialog(Of PrintPreviewDialog)(Sub(d) d.Close())
+        App.Click(App.Main.M_program, App.Main.PrintPreview)
+        App.AllAnswered()
+        RemoveHandler App.Main.PrintDocument1.PrintPage, count
+        Assert.True(pages > 0)
+
         Dim folder = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim before = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder).Length, 0)
         Dim print = DirectCast(GetType(PrintDialog).GetField("accept_button", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(App.Main.PrintDialog1), Button)
