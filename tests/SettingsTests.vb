@@ -138,14 +138,15 @@ Public Class SettingsTests
     End Sub
 
     ''' <summary>
-    ''' Help > Contents hands the help file to the help viewer; with none here, Mono says so in a
-    ''' message and the program goes on.
+    ''' Help > Contents hands the help file in the folder the program runs from to the help viewer;
+    ''' with none here, Mono says so in a message that names the file, and the program goes on.
     ''' </summary>
     <Fact>
-    Public Sub HelpContentsGoesOn()
+    Public Sub HelpContentsOpensHelpFile()
         App.OnMessage()
         App.Click(App.Main.HelpMenu, App.Main.Help_Mr_Smith)
         App.AllAnswered()
-        Assert.Contains("Mr_Smith4_1", App.Messages.Last())
+        Dim named = Text.RegularExpressions.Regex.Match(App.Messages.Last(), "Mr_Smith4_1.\.chm").Value
+        Assert.True(IO.File.Exists(named), App.Messages.Last())
     End Sub
 End Class
