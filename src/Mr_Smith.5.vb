@@ -1,4 +1,4 @@
-﻿Imports Mr_Smith_ver4.Mr_Smith_common
+Imports Mr_Smith_ver4.Mr_Smith_common
 
 Partial Friend Class Mr_Smith
     Inherits System.Windows.Forms.Form
