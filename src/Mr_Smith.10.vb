@@ -218,7 +218,7 @@ Partial Class Mr_Smith
         If m.Msg <> &H20A OrElse Not Enabled OrElse m.HWnd = MainWindow.Handle OrElse m.HWnd = MainWindowPanel.Handle _
             OrElse Not MainWindowPanel.RectangleToScreen(MainWindowPanel.ClientRectangle).Contains(MousePosition) Then Return False
         ' The delta is the signed high word of WParam: 120 a notch up, -120 a notch down.
-        MainWindowPanel_MouseWheel(MainWindowPanel, New MouseEventArgs(MouseButtons.None, 0, 0, 0, CInt((m.WParam.ToInt64() >> 16 And &HFFFF) Xor &H8000) - &H8000))
+        MainWindowPanel_MouseWheel(MainWindowPanel, New MouseEventArgs(MouseButtons.None, 0, 0, 0, CInt((m.WParam.ToInt64() << 32) >> 48)))
         Return True
     End Function
 

@@ -178,7 +178,7 @@ Public Class LicensedTests
         ' The Tools items follow the licence on the program's next refresh tick.
         Threading.Thread.Sleep(500)
         App.Click(App.Main.M_tool, App.Main.Chart2ClipBoard)
-        Assert.Contains("BITMAP", App.Tool("xclip", "-selection clipboard -t TARGETS -o"))
+        Assert.Contains("PIXMAP", App.Tool("xclip", "-selection clipboard -t TARGETS -o"))
         Assert.NotEqual("", App.Tool("xclip", "-selection clipboard -t BITMAP -o"))
         App.Click(App.Main.M_tool, App.Main.AllMarkers2ClipBoard)
         Assert.Contains("25", ClipboardCsv())
