@@ -9,11 +9,17 @@ Public Class ExitTests
         Return App.Tool("xdotool", arguments)
     End Function
 
+    ''' <summary>
+    ''' The windows there before the program starts: the tests' own program has windows of the same
+    ''' titles at the same place, and its File > Exit would end the tests.
+    ''' </summary>
+    Private Shared Before As String()
+
     Private Shared Function WaitWindow(title As String) As String
         Dim limit = DateTime.Now.AddSeconds(30)
         Do While DateTime.Now < limit
-            Dim found = Xdotool($"search --name ""{title}""")
-            If found <> "" Then Return found.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Last()
+            Dim found = Xdotool($"search --onlyvisible --name ""{title}""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Except(Before)
+            If found.Any() Then Return found.Last()
             Threading.Thread.Sleep(300)
         Loop
         Return ""
@@ -33,6 +39,10 @@ Public Class ExitTests
         Dim exe = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "bin", "Debug", "net48", "MrSmithver4.exe"))
         Dim start = New ProcessStartInfo("mono", $"""{exe}""") With {.WorkingDirectory = folder, .UseShellExecute = False, .RedirectStandardError = True}
 
+        ' A search that meets a window as it goes away prints nothing.
+        Do
+            Before = Xdotool("search --name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Loop While Before.Length = 0 AndAlso App.Main IsNot Nothing
         Dim first = Process.Start(start)
         Try
             Dim condition = WaitWindow("Calculating conditions")
