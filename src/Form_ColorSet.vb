@@ -92,12 +92,12 @@ Public Class Form_ColorSet
         Plot_Graph.color51 = color51
         Plot_Graph.color52 = color52
         Mr_Smith_common.Sys.English = SelectedEnglish.Checked
-        ' Radius clamp: "-1" gives 0.1, "2.5" gives 2, text that does not parse gives 0.9.
+        ' Radius clamp: "0.05" or "-1" gives 0.1, "2.5" gives 2, text that does not parse gives 0.9.
         Dim tmpRvalue As Single
         Dim dummy As Boolean
         dummy = Single.TryParse(RadiusOfSmith.Text, tmpRvalue)
         If dummy Then
-            If tmpRvalue < 0 Then
+            If tmpRvalue < 0.1 Then
                 Mr_Smith_common.SmithChartR = 0.1
             ElseIf tmpRvalue > 2 Then
                 Mr_Smith_common.SmithChartR = 2
@@ -157,78 +157,89 @@ Public Class Form_ColorSet
 
 
     Private Sub CHG_Zchart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CHG_Zchart.Click
-        ColorDialog1.Color = Plot_Graph.color21
-        ColorDialog1.ShowDialog()
-        color21 = ColorDialog1.Color
+        ColorDialog1.Color = color21
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color21 = ColorDialog1.Color
+        End If
 
         SetColorPanel()
     End Sub
 
     Private Sub CHG_Ychart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CHG_Ychart.Click
-        ColorDialog1.Color = Plot_Graph.color22
-        ColorDialog1.ShowDialog()
-        color22 = ColorDialog1.Color
+        ColorDialog1.Color = color22
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color22 = ColorDialog1.Color
+        End If
         SetColorPanel()
     End Sub
     Private Sub CHG_nZchart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CHG_nZchart.Click
-        ColorDialog1.Color = Plot_Graph.color23
-        ColorDialog1.ShowDialog()
-        color23 = ColorDialog1.Color
+        ColorDialog1.Color = color23
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color23 = ColorDialog1.Color
+        End If
         SetColorPanel()
     End Sub
     Private Sub Chg_nYchart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Chg_nYchart.Click
-        ColorDialog1.Color = Plot_Graph.color24
-        ColorDialog1.ShowDialog()
-        color24 = ColorDialog1.Color
+        ColorDialog1.Color = color24
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color24 = ColorDialog1.Color
+        End If
         SetColorPanel()
     End Sub
 
     Private Sub GHG_RXGB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GHG_RXGB.Click
-        ColorDialog1.Color = Plot_Graph.color31
-        ColorDialog1.ShowDialog()
-        color31 = ColorDialog1.Color
+        ColorDialog1.Color = color31
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color31 = ColorDialog1.Color
+        End If
         SetColorPanel()
     End Sub
 
     Private Sub CHG_Conj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CHG_Conj.Click
-        ColorDialog1.Color = Plot_Graph.color32
-        ColorDialog1.ShowDialog()
-        color32 = ColorDialog1.Color
+        ColorDialog1.Color = color32
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color32 = ColorDialog1.Color
+        End If
         SetColorPanel()
     End Sub
 
     Private Sub CHG_SWRCsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CHG_SWRCsr.Click
-        ColorDialog1.Color = Plot_Graph.color41
-        ColorDialog1.ShowDialog()
-        color41 = ColorDialog1.Color
+        ColorDialog1.Color = color41
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color41 = ColorDialog1.Color
+        End If
         SetColorPanel()
     End Sub
 
     Private Sub CHG_QCsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CHG_QCsr.Click
-        ColorDialog1.Color = Plot_Graph.color42
-        ColorDialog1.ShowDialog()
-        color42 = ColorDialog1.Color
+        ColorDialog1.Color = color42
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color42 = ColorDialog1.Color
+        End If
         SetColorPanel()
     End Sub
 
     Private Sub CHG_ImpCsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CHG_ImpCsr.Click
-        ColorDialog1.Color = Plot_Graph.color43
-        ColorDialog1.ShowDialog()
-        color43 = ColorDialog1.Color
+        ColorDialog1.Color = color43
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color43 = ColorDialog1.Color
+        End If
         SetColorPanel()
     End Sub
 
     Private Sub CHG_FrqLocus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CHG_FrqLocus.Click
-        ColorDialog1.Color = Plot_Graph.color51
-        ColorDialog1.ShowDialog()
-        color51 = ColorDialog1.Color
+        ColorDialog1.Color = color51
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color51 = ColorDialog1.Color
+        End If
         SetColorPanel()
     End Sub
 
     Private Sub CHG_FreqMkr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CHG_FreqMkr.Click
-        ColorDialog1.Color = Plot_Graph.color52
-        ColorDialog1.ShowDialog()
-        color52 = ColorDialog1.Color
+        ColorDialog1.Color = color52
+        If ColorDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            color52 = ColorDialog1.Color
+        End If
         SetColorPanel()
 
     End Sub

@@ -497,7 +497,7 @@ Class UTL1
             ' below adds one leading space when the gap is odd. Example: k = 8 and length 5
             ' give one space each side (7), then one more in front (8).
             If CInt((k - Len(GMK)) / 2) <> 0 Then
-                For GMKint = 1 To (k - Len(GMK)) / 2
+                For GMKint = 1 To (k - Len(GMK)) \ 2
                     GMK = " " + GMK + " "
                 Next GMKint
             End If

@@ -189,15 +189,15 @@ Partial Class Mr_Smith
         If Wd > 0 Then
             If Mag < 30 Then
                 ' A standard wheel notch reports a Delta of 120, so one notch changes Mag by one
-                ' and a Delta of 360 changes it by three. CInt rounds a fractional step to the
-                ' nearest integer.
-                Mag = CInt(Mag + e.Delta / 120)
+                ' and a Delta of 360 changes it by three, up to 30. CInt rounds a fractional step
+                ' to the nearest integer.
+                Mag = Math.Min(30, CInt(Mag + e.Delta / 120))
             Else
                 Mag = 30
             End If
         ElseIf Wd < 0 Then
             If Mag > 0 Then
-                Mag = CInt(Mag + e.Delta / 120)
+                Mag = Math.Max(0, CInt(Mag + e.Delta / 120))
             Else
                 Mag = 0
             End If

@@ -153,18 +153,18 @@ Partial Friend Class Mr_Smith
             'MarkerExist
             SeriseElementToolStripMenuItem.Enabled = Enable.Rotate.Serial
             FromFileToolStripMenuItem.Enabled = Enable.Rotate.S_Imported
-            FromClipBoardToolStripMenuItem.Enabled = Enable.Rotate.S_Imported
+            FromClipBoardToolStripMenuItem.Enabled = Enable.Rotate.S_Pasted
             ParallelElementToolStripMenuItem.Enabled = Enable.Rotate.Pararel
             FromFileToolStripMenuItem1.Enabled = Enable.Rotate.P_Imported
-            FromClipBoardToolStripMenuItem1.Enabled = Enable.Rotate.P_Imported
+            FromClipBoardToolStripMenuItem1.Enabled = Enable.Rotate.P_Pasted
             TransmitionLineToolStripMenuItem.Enabled = Enable.Rotate.Line
         Else
             SeriseElementToolStripMenuItem.Enabled = Enable.Rotate.Serial
             FromFileToolStripMenuItem.Enabled = Enable.Rotate.S_Imported
-            FromClipBoardToolStripMenuItem.Enabled = Enable.Rotate.S_Imported
+            FromClipBoardToolStripMenuItem.Enabled = Enable.Rotate.S_Pasted
             ParallelElementToolStripMenuItem.Enabled = Enable.Rotate.Pararel
             FromFileToolStripMenuItem1.Enabled = Enable.Rotate.P_Imported
-            FromClipBoardToolStripMenuItem1.Enabled = Enable.Rotate.P_Imported
+            FromClipBoardToolStripMenuItem1.Enabled = Enable.Rotate.P_Pasted
             TransmitionLineToolStripMenuItem.Enabled = Enable.Rotate.Line
         End If
         'Both
@@ -190,7 +190,7 @@ Partial Friend Class Mr_Smith
         ' from the preceding text.
         MsgText = Msg.EraseMarkDialogMsg1 & Str(ActiveMarker) & Msg.EraseMarkDialogMsg2
         style = MsgBoxStyle.OkCancel Or
-            MsgBoxStyle.Critical Or MsgBoxStyle.Question _
+            MsgBoxStyle.Exclamation _
             Or MsgBoxStyle.DefaultButton2
         TitleBarMessage = Text
         ans = MsgBox(MsgText, style, TitleBarMessage)
@@ -277,7 +277,7 @@ Partial Friend Class Mr_Smith
             MarkerList.Items.Add(NewMarkItem)
         Else
             MarkerList.SelectedIndex = LastMarker
-            MarkerList.SelectedItem = NewMarkItem
+            MarkerList.Items(LastMarker) = NewMarkItem
         End If
         ' LastMarker must be a valid index in MarkerList at this point.
         MarkerList.SelectedIndex = LastMarker
@@ -341,24 +341,24 @@ Partial Friend Class Mr_Smith
         Select Case Tp
             Case 0
                 Call msc.dispZ(Mkr, MkrUnit, MkrSts, MkrMag)
-                Dim MkrVal0Mag As Double = MkrSts
-                Dim MkrVal0Re As Double = MkrMag
+                Dim MkrVal0Mag As String = MkrSts
+                Dim MkrVal0Re As String = MkrMag
             Case 1
                 Call msc.dispZ(Mkr, MkrUnit, MkrSts, MkrMag)
-                Dim MkrVal1Mag As Double = MkrSts
-                Dim MkrVal1Re As Double = MkrMag
+                Dim MkrVal1Mag As String = MkrSts
+                Dim MkrVal1Re As String = MkrMag
             Case 2
-                Dim MkrVal2Mag As Double = UTL.GMK(Re)
-                Dim MkrVal2Re As Double = Strings.Left(Str(Im), 8)
+                Dim MkrVal2Mag As String = UTL.GMK(Re)
+                Dim MkrVal2Re As String = Strings.Left(Str(Im), 8)
                 MkrUnit = "u ∠"
             Case 4
-                Dim MkrVal4Mag As Double = UTL.GMK(Re)
-                Dim MkrVal4Re As Double = Strings.Left(Str(Im), 8)
+                Dim MkrVal4Mag As String = UTL.GMK(Re)
+                Dim MkrVal4Re As String = Strings.Left(Str(Im), 8)
                 MkrUnit = "u ∠"
             Case 3
                 Call msc.dispZ(Mkr, MkrUnit, MkrSts, MkrMag)
-                Dim MkrVal3Mag As Double = MkrSts
-                Dim MkrVal3Re As Double = MkrMag
+                Dim MkrVal3Mag As String = MkrSts
+                Dim MkrVal3Re As String = MkrMag
             Case Else
 
         End Select
@@ -684,7 +684,7 @@ Partial Friend Class Mr_Smith
         ' rebuilds the chart. Otherwise only a redraw is needed.
         If Sys.FrqChanged Then
             If Mr_Smith_common.Zo.Im = 0 Then
-                DrawQcursor.Enabled = True
+                DrawQcursor.Enabled = Enable.Chart.Qcursor.Draw
             Else
                 DrawQcursor.Enabled = False
             End If

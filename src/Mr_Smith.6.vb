@@ -203,7 +203,7 @@ Partial Friend Class Mr_Smith
                 Select Case Mkr(0, j).Tp
                     Case 0
                         cmn.GammatoZ(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
-                        If Mkr(0, j).Tp = -1 Then
+                        If Mkr(0, j).Norm Then
                             WkZ.Re = Re
                             WkZ.Im = Im
                             WkZ = cmp.Cdev(WkZ, Mr_Smith_common.Zo)
@@ -215,7 +215,7 @@ Partial Friend Class Mr_Smith
                     Case 1
                         cmn.GammatoZ(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
                         cmn.YtoZ(Re, Im, WkRe, WkIm)
-                        If Mkr(0, j).Tp = -1 Then
+                        If Mkr(0, j).Norm Then
                             wkZ2.Re = WkRe
                             wkZ2.Im = WkIm
                             wkZ2 = cmp.Cmpl(wkZ2, Mr_Smith_common.Zo)
@@ -302,7 +302,7 @@ Partial Friend Class Mr_Smith
                 Select Case Mkr(0, j).Tp
                     Case 0
                         cmn.GammatoZ(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
-                        If Mkr(0, j).Tp = -1 Then
+                        If Mkr(0, j).Norm Then
                             WkZ.Re = Re
                             WkZ.Im = Im
                             WkZ = cmp.Cdev(WkZ, Mr_Smith_common.Zo)
@@ -315,7 +315,7 @@ Partial Friend Class Mr_Smith
                     Case 1
                         cmn.GammatoZ(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
                         cmn.YtoZ(Re, Im, WkRe, WkIm)
-                        If Mkr(0, j).Tp = -1 Then
+                        If Mkr(0, j).Norm Then
                             wkZ2.Re = WkRe
                             wkZ2.Im = WkIm
                             wkZ2 = cmp.Cmpl(wkZ2, Mr_Smith_common.Zo)
@@ -654,13 +654,13 @@ Partial Friend Class Mr_Smith
                             If Mr_Smith_common.frequency(j) <> Buf.Table(j, 0) Then
                                 Call DskErrMsg(Msg.LoadMkrErrMsg8, Msg.LoadMkrErrMsg6)
                                 ImportMkrFromclipBoardCSV = False
+                                Exit For
                             End If
                         Next
                     End If
-                ' Fmode 1 adopts the pasted sweep. LastFrq is the last row index, so the point
-                ' count is LastFrq + 1.
+                ' Fmode 1 adopts the pasted sweep. LastFrq is the number of rows read.
                 Case 1 'Non CHK
-                    Sys.Point = Buf.LastFrq + 1
+                    Sys.Point = Buf.LastFrq
                     ' A single point turns frequency sweep off.
                     If Sys.Point > 1 Then
                         Sys.FrqSweep = True

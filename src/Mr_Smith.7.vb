@@ -114,7 +114,7 @@ Error_Handler:
         Table.ValidTable = False
         If M = 0 Then
             'check Header
-            Do
+            Do While cnt < Sz
                 w = Str.Substring(cnt, 1)
                 Select Case w
                     Case ",", vbTab
@@ -129,29 +129,29 @@ Error_Handler:
                         tmp = tmp + w
                 End Select
                 cnt = cnt + 1
-            Loop While cnt <= Sz
+            Loop
             ' Text without any line break has a header but no rows, so it is rejected.
             ConvStr2Tbl = False
             Exit Function
             'read parameter
 EndHeader:
-            ' p is the index of the last header field, and / divides in floating point. CShort
-            ' rounds halves to even, so p = 4 gives 2 and p = 6 also gives 2.
-            Table.LastMkr = CShort((p - 1) / 2)
+            ' p is the index of the last header field; after the frequency each marker has two, so
+            ' p = 4 gives 1 and p = 6 gives 2.
+            Table.LastMkr = CShort((p - 1) \ 2)
             Table.ValidHeader = True
             cnt = cnt + 1
             tmp = ""
         End If
 
 
-        Do
+        Do While (r < Table.jmax) And (cnt < Sz)
             w = Str.Substring(cnt, 1)
             Select Case w
                 Case ",", vbTab
                     ' Consecutive separators do not advance the column, because an empty field is
                     ' skipped.
                     If tmp = "" Then Exit Select
-                    Table.Table(r, k) = Double.Parse(tmp)
+                    Table.Table(r, k) = Double.Parse(tmp, Globalization.CultureInfo.InvariantCulture)
                     k += 1
                     ' Columns beyond imax overwrite the last column. imax starts as the caller's
                     ' bound and then becomes the last column index of the previous row.
@@ -160,19 +160,23 @@ EndHeader:
                 Case vbCrLf, vbCr, vbLf
                     ' With CRLF the CR ends the row, and the LF finds tmp empty and is ignored.
                     If tmp = "" Then Exit Select
-                    Table.Table(r, k) = Double.Parse(tmp)
+                    Table.Table(r, k) = Double.Parse(tmp, Globalization.CultureInfo.InvariantCulture)
                     r += 1
                     Table.LastFrq = r
-                    Table.LastMkr = CShort((k - 1) / 2)
+                    Table.LastMkr = CShort((k - 1) \ 2)
                     Table.imax = k
                     k = 0
                     tmp = ""
                 Case "0", "1", "2", "3", "4", "5", "6", "7", "8", "9", "."
                     tmp = tmp + w
-                    ' The last character of text without a closing line break still stores its
-                    ' value.
+                    ' The last character of text without a closing line break ends its row as a
+                    ' line break does.
                     If cnt >= Sz - 1 Then
-                        Table.Table(r, k) = Double.Parse(tmp)
+                        Table.Table(r, k) = Double.Parse(tmp, Globalization.CultureInfo.InvariantCulture)
+                        r += 1
+                        Table.LastFrq = r
+                        Table.LastMkr = CShort((k - 1) \ 2)
+                        Table.imax = k
                     End If
                 Case "e", "E"
                     ' An exponent letter is accepted only right after a digit. Anything else fails
@@ -208,7 +212,7 @@ EndHeader:
             End Select
 NextLoop1:
             cnt += 1
-        Loop While ((r < Table.jmax) And (cnt < Sz))
+        Loop
         Table.ValidTable = True
         Table.jmax = r
 End Function
@@ -335,6 +339,8 @@ Private Function LoadMkrCsv(ByVal tp As Integer) As Boolean
 
                 i += 1
             Loop
+            ' Fewer records than the declared count are a read error too.
+            If i < Point Then GoTo Error_Handler
 
             ' Math.Round rounds halves to even. Point = 5 gives Round(2.5) = 2, so index 1. Point
             ' = 1 gives -1, which is clamped to 0.
@@ -412,8 +418,9 @@ Private Sub ImportCsrMain(ByVal tp As Integer)
                 TypCsrName.ShowDialog()
                 MainWindow.Refresh() 'it can rewrite marker information.
             Else
-                ' On failure the record becomes NOP. Both counters are rolled back only for a slot
-                ' other than 0; a NOP slot 0 is reused by the next import.
+                ' On failure the record becomes NOP and the table counter is rolled back. The cursor
+                ' counter is rolled back only for a slot other than 0; a NOP slot 0 is reused by the
+                ' next import.
                 With CsrRec(i)
                     .Operation = Operation.NOP
                     .Operand.Re = 0
@@ -421,8 +428,8 @@ Private Sub ImportCsrMain(ByVal tp As Integer)
                 End With
                 If i <> 0 Then
                     LastCursor -= 1
-                    LastCsrTable -= 1
                 End If
+                LastCsrTable -= 1
             End If
 
         End If

@@ -30,9 +30,8 @@ Partial Class Mr_Smith
             .CheckFileExists = True
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 path = .FileName
-                ' The extension test is case-sensitive. A name ending in "SMT" or "CSV" matches no
-                ' case, ret stays False, and nothing is imported.
-                Select Case Microsoft.VisualBasic.Right(path, 3)
+                ' The extension is compared in lower case, so "SMT" and "CSV" are read too.
+                Select Case LCase(Microsoft.VisualBasic.Right(path, 3))
                     Case "smt"
                         MkrHead.Filename = path
                         ret = LoadMkrSmtForConnect(MkrHead, tempfrq, tempMkr, tempCsr, title)
@@ -157,7 +156,7 @@ Partial Class Mr_Smith
             .CheckFileExists = True
             If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 path = .FileName
-                Select Case Microsoft.VisualBasic.Right(path, 3)
+                Select Case LCase(Microsoft.VisualBasic.Right(path, 3))
                     Case "smt"
                         TempHeader.Filename = path
                         ret = LoadMkrSmtForConnect(TempHeader, Tempfrq, TempMkr, TempCsr, ErrMsg)
@@ -231,18 +230,19 @@ Partial Class Mr_Smith
                     For i As Integer = 0 To Sys.Point - 1
                         isNormarised = Mr_Smith_common.frequency(i) / NewMarker.Table(i, 0)
                         ' Each pasted frequency must be within 0.01 percent of the current sweep.
-                        ' At 1 GHz, 1000.05 MHz gives a ratio of about 0.99995 and passes. Every
-                        ' point is checked, and each mismatching point shows its own message.
+                        ' At 1 GHz, 1000.05 MHz gives a ratio of about 0.99995 and passes. The
+                        ' first mismatching point shows the message and ends the check.
                         If isNormarised > 1.0001 Or isNormarised < 0.9999 Then
                             DskErrMsg(Msg.LoadMkrErrMsg8, Msg.LoadMkrErrMsg6)
                             ret = False
+                            Exit For
                         End If
                     Next
                 End If
             Case GUI.VNAfmt
-                ' LastFrq is the last row index, so LastFrq 200 means 201 points. VNA format
-                ' replaces the whole current sweep with the pasted frequencies.
-                Sys.Point = NewMarker.LastFrq + 1
+                ' LastFrq is the number of rows read. VNA format replaces the whole current
+                ' sweep with the pasted frequencies.
+                Sys.Point = NewMarker.LastFrq
                 If Sys.Point > 1 Then
                     Sys.FrqSweep = True
                 Else

@@ -205,7 +205,7 @@ Partial Friend Class Mr_Smith
         If JobName = Msg.TitleNew Then
             SaveMkrAsNewFile()
         Else
-            If Strings.Right(JobName, 3) <> "smt" Then
+            If LCase(Strings.Right(JobName, 3)) <> "smt" Then
                 SaveMkrAsNewFile()
             Else
                 MkrSave = SaveMkrSmt()
@@ -256,13 +256,17 @@ L0:
     End Sub
 
     Private Sub HardCopy_Click_1(sender As Object, e As EventArgs) Handles HardCopy.Click
+        On Error GoTo L0
         Dim Controller = PrintDocument1.PrintController
         PrintDialog1.Document = PrintDocument1
         If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             PrintDocument1.Print()
         End If
         PrintDocument1.PrintController = Controller
-
+        Exit Sub
+L0:
+        PerrMsg(Msg.PrinterErr)
+        On Error GoTo 0
     End Sub
 
     Private Sub InportMagPhase_Click_1(sender As Object, e As EventArgs)
@@ -697,7 +701,7 @@ L0:
     ''' Only the conjugate eraser also refreshes its own enable flag after erasing.
     ''' </summary>
     Private Sub EraseConj_Click_1(sender As Object, e As EventArgs) Handles EraseConj.Click
-        Dim MainObj As New Mr_Smith_ver4.Mr_Smith
+        Dim MainObj As Mr_Smith_ver4.Mr_Smith = Me
         Dim EraseCirCode As Integer
         Dim Dword As Boolean
 

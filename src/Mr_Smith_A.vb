@@ -174,8 +174,8 @@ Partial Friend Class Mr_Smith
                         Write(1, CsrRec(j).Operand.Re)
                         Write(1, CsrRec(j).Operation)
 
-                        If CsrRec(LastCsrNum).OperandTxt = "" Then _
-                            CsrRec(LastCsrNum).OperandTxt = " "
+                        If CsrRec(j).OperandTxt = "" Then _
+                            CsrRec(j).OperandTxt = " "
 
                         Write(1, CsrRec(j).OperandTxt)
 
@@ -449,7 +449,7 @@ SaveMkrTxtError1:
         Dim TypeOfMsg As MsgBoxStyle
 
         Beep()
-        TypeOfMsg = MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton3
+        TypeOfMsg = MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton3
         DataNoSaveMsg = MsgBox(Msg, TypeOfMsg, TTL)
     End Function
 
@@ -478,6 +478,8 @@ SaveMkrTxtError1:
                     Mkr2ClipboardMain = False
                 End If
         End Select
+        ' Nothing to copy leaves the clipboard as it was.
+        If Mkr2ClipboardMain = False Then Exit Function
 
         'マーカーデータをテキストでコピー
         bytBuffer = System.Text.Encoding.Default.GetBytes(sDataCsv)

@@ -56,8 +56,8 @@ Public Class Mr_Smith_Marker
 
 
         ' Operand holds the number of another marker, so references must be fixed before the rows
-        ' are shifted. References to the deleted marker are cut (&HFF), and higher ones drop by
-        ' one to match the new numbering.
+        ' are shifted. References to the deleted marker are cut (&HFF), and higher ones, other than
+        ' one cut before, drop by one to match the new numbering.
         For m As Integer = 0 To LastMarker
             For nfrq As Integer = 0 To Sys.Point - 1
                 Dim num = Mkr(nfrq, m).Operand
@@ -66,7 +66,7 @@ Public Class Mr_Smith_Marker
                     Mkr(nfrq, m).Operation = 0
                     Mkr(nfrq, m).Txt = Txt
                     Mkr(nfrq, m).LenTxt = Len(Mkr(nfrq, m).Txt)
-                ElseIf num > ActiveMarker Then
+                ElseIf num > ActiveMarker AndAlso num <> &HFF Then
                     Mkr(nfrq, m).Operand = Mkr(nfrq, m).Operand - 1
                 End If
             Next
@@ -95,6 +95,11 @@ Public Class Mr_Smith_Marker
             tmpState = CsrStatus(m)
             CsrStatus(m - 1) = tmpState
         Next
+        ' The last slot, moved down or deleted, is left empty for the next marker.
+        For nfrq As Integer = 0 To Sys.Point - 1
+            Mkr(nfrq, LastMarker).Check = False
+        Next
+        CsrStatus(LastMarker) = Nothing
         LastMarker -= 1
         ' Deleting the only marker takes LastMarker to -1. It is put back to 0 and the table is
         ' flagged clear, which also turns off the rotate modes.

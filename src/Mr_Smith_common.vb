@@ -209,9 +209,9 @@ Friend Class Mr_Smith_common
         Dim utl As UTL2
         utl = New UTL2
         Dim tl As Double
-        ' tl is the electrical length in units of Gen.Pie radians; only its fractional part is
-        ' tested below.
-        tl = utl.beta(frequency, Ep) * L / Gen.Pie
+        ' tl is the electrical length in wavelengths (2·Gen.Pie radians); only its fractional part
+        ' is tested below, where a quarter and three quarters make the tangent infinite.
+        tl = utl.beta(frequency, Ep) * L / (2 * Gen.Pie)
         Dim fraction As Double
         fraction = tl - Int(tl)
         If fraction = 0.25 Then

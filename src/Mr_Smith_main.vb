@@ -79,7 +79,8 @@ Partial Friend Class Mr_Smith
         Exit Sub
 
 PrnErr:
-        ' An error ends printing, because HasMorePages stays False.
+        ' An error ends printing, because HasMorePages stays False; the next job starts at page one.
+        cmn.PrintPageCount = 0
         Call PerrMsg(cmn.Msg.PrinterErr)
         On Error GoTo 0
 
@@ -182,7 +183,7 @@ PrnErr:
 
                 If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     FileName = .FileName
-                    Ext = VB.Right(FileName, 3)
+                    Ext = LCase(VB.Right(FileName, 3))
 
                     Select Case Ext
                         Case "smt"
@@ -204,7 +205,7 @@ PrnErr:
                                 cmn.Sys.StartFrq = sysDat.StartFrq
                                 cmn.Sys.StopFrq = sysDat.StopFrq
                                 cmn.Sys.Point = sysDat.Point
-                                cmn.Sys.CenterFrq = sysDat.Point
+                                cmn.Sys.CenterFrq = sysDat.StartFrq + (sysDat.StopFrq - sysDat.StartFrq) / 2.0#
                                 cmn.Active_frq = sysDat.ActiveFrequency
                                 cmn.Sys.FrqSweep = sysDat.FrqSweep
                                 ' The tables are resized from the new point count, so earlier
@@ -252,13 +253,13 @@ PrnErr:
         Dim delta As Double
         Dim WorkPoint As Short = Mr_Smith_common.Sys.Point - 2
 
-        ' Example: StartFrq 1e6, StopFrq 2e6, Point 11 gives delta 1e5. Steps are compared by
-        ' exact equality, so one step differing only by rounding reports a non-linear sweep. With
-        ' Point 1 the loop never runs and the result is True.
+        ' Example: StartFrq 1e6, StopFrq 2e6, Point 11 gives delta 1e5. A step within 0.001 % of
+        ' delta counts as equal, so rounding does not make a sweep non-linear. With Point 1 the
+        ' loop never runs and the result is True.
         delta = (Mr_Smith_common.Sys.StopFrq - Mr_Smith_common.Sys.StartFrq) / (Mr_Smith_common.Sys.Point - 1)
         CheckFrqInterval = True
         For m = 0 To WorkPoint
-            If Mr_Smith_common.frequency(m + 1) - Mr_Smith_common.frequency(m) = delta Then
+            If Math.Abs(Mr_Smith_common.frequency(m + 1) - Mr_Smith_common.frequency(m) - delta) <= Math.Abs(delta) * 0.00001 Then
                 CheckFrqInterval = True
             Else
                 CheckFrqInterval = False
@@ -577,7 +578,7 @@ FileR_err:
                     ' any other ending saves nothing.
                     Case 5
                         'ファイル名拡張子指定
-                        fileName = VB.Right(Mr_Smith_common.JobName, 3)
+                        fileName = LCase(VB.Right(Mr_Smith_common.JobName, 3))
                         Select Case fileName
                             Case "smt"
                                 Mr_Smith_common.SmtVersion = 4

@@ -103,6 +103,8 @@ Friend Class Plot_Graph
          Case 15 : Return color15
          Case 21 : Return color21
          Case 22 : Return color22
+         Case 23 : Return color23
+         Case 24 : Return color24
          Case 31 : Return color31
          Case 32 : Return color32
          Case 41 : Return color41
@@ -345,7 +347,9 @@ Friend Class Plot_Graph
       Dim xx1 As Double, yy1 As Double, xx2 As Double, yy2 As Double
       Zchart.ZtoGamma(R1, X1, xx1, yy1)
       Zchart.ZtoGamma(R2, X2, xx2, yy2)
-      Call Draw_line(PlotAria, xx1, yy1, xx2, yy2, Gen_Pen_Data(c, w))
+      Dim pn As System.Drawing.Pen = Gen_Pen_Data(c, w)
+      Call Draw_line(PlotAria, xx1, yy1, xx2, yy2, pn)
+      pn.Dispose()
    End Sub
 
    Friend Sub markNO(ByRef PlotAria As System.Drawing.Bitmap, ByVal X As Double, ByVal Y As Double, ByVal frq As Integer, ByVal no As Integer, ByVal TxtMode As Integer)

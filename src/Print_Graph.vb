@@ -247,7 +247,9 @@ Public Class Print_Graph
         Dim Gy2 As Double
         mc.ZtoGamma(R1, X1, Gx1, Gy1)
         mc.ZtoGamma(R2, X2, Gx2, Gy2)
-        Draw_line(Gx1, Gy1, Gx2, Gy2, Gen_Pen_Data(c, w, e), e)
+        Dim pen_p As Pen = Gen_Pen_Data(c, w, e)
+        Draw_line(Gx1, Gy1, Gx2, Gy2, pen_p, e)
+        pen_p.Dispose()
     End Sub
 
     ''' <summary>
@@ -283,6 +285,8 @@ Public Class Print_Graph
         End Select
 
         e.Graphics.DrawString(num, myFont, mb, Mx, My + 4)
+        myFont.Dispose()
+        mb.Dispose()
     End Sub
 
     Friend Sub plotGM(Gx As Double, Gy As Double, c As Integer, e As Printing.PrintPageEventArgs)

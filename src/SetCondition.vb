@@ -281,7 +281,7 @@ Public Class SetCondition
         Beep()
         ' DefaultButton2 makes Cancel the default, so pressing Enter does not discard the current
         ' results.
-        Return MsgBox(Msg.ChgConditionMsg, CType(MsgBoxStyle.OkCancel + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question, MsgBoxStyle), Me.Text)
+        Return MsgBox(Msg.ChgConditionMsg, CType(MsgBoxStyle.OkCancel + MsgBoxStyle.Exclamation + MsgBoxStyle.DefaultButton2, MsgBoxStyle), Me.Text)
 
     End Function
 

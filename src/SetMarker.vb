@@ -336,7 +336,7 @@ Public Class SetMarker
                 Call RepeatMarkerSetting()
             End If
         End If
-        Dim KmgSts As Boolean
+        Dim KmgSts, KmgStsIm As Boolean
         If SetMkr = True Then
             Select Case MkrSetSts.Command
                 Case 100
@@ -359,18 +359,23 @@ Public Class SetMarker
                     NewMkrTp = 0
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, KmgSts)
-                    Im = UTL.KMG(ZIm.Text, KmgSts)
+                    Im = UTL.KMG(ZIm.Text, KmgStsIm)
                 Case 102
                     NewMkrTp = 1
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, KmgSts)
-                    Im = UTL.KMG(ZIm.Text, KmgSts)
+                    Im = UTL.KMG(ZIm.Text, KmgStsIm)
                 Case 103
                     NewMkrTp = 2
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, KmgSts)
-                    Im = UTL.KMG(ZIm.Text, KmgSts)
+                    Im = UTL.KMG(ZIm.Text, KmgStsIm)
             End Select
+            ' A value that does not read as a number is not stored; the dialog beeps and stays open.
+            If KmgSts Or KmgStsIm Then
+                Beep()
+                Exit Sub
+            End If
             ' Only selected rows receive the value; unselected frequencies keep what they had.
             For i = 0 To Sys.Point - 1
                 If frequency.GetSelected(i) = True Then
@@ -473,7 +478,7 @@ Public Class SetMarker
         Dim MouseRe, MouseIm, Re, Im As Double
         Dim NewMkrTp, Mkrval, i As Integer
         Dim val As COMPLEX
-        Dim chk As Boolean
+        Dim chk, chkIm As Boolean
         Dim SetMkr As Boolean = True
         ' With both boxes empty nothing is stored; the beep is the only feedback.
         If ZRe.Text = "" And ZIm.Text = "" Then
@@ -501,18 +506,23 @@ Public Class SetMarker
                     NewMkrTp = 0
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, chk)
-                    Im = UTL.KMG(ZIm.Text, chk)
+                    Im = UTL.KMG(ZIm.Text, chkIm)
                 Case 102
                     NewMkrTp = 1
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, chk)
-                    Im = UTL.KMG(ZIm.Text, chk)
+                    Im = UTL.KMG(ZIm.Text, chkIm)
                 Case 103
                     NewMkrTp = 2
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, chk)
-                    Im = UTL.KMG(ZIm.Text, chk)
+                    Im = UTL.KMG(ZIm.Text, chkIm)
             End Select
+            ' As on OK, a value that does not read as a number is not stored.
+            If chk Or chkIm Then
+                Beep()
+                Exit Sub
+            End If
             For i = 0 To Sys.Point - 1
                 If frequency.GetSelected(i) = True Then
                     val.Re = 0

@@ -103,7 +103,7 @@ Public Class FileTests
         Assert.Equal(Msg.DskErrMSG2, App.Messages.Last())
     End Sub
 
-    ''' <summary>File > Open > Frequency table takes the sweep of a calculation file and clears the markers.</summary>
+    ''' <summary>File > Open > Frequency table takes the sweep of a calculation file, centred between its ends, and clears the markers.</summary>
     <Fact>
     Public Sub FrequencyTableFromFile()
         Dim file = Path.Combine(Folder, "mkr.csv")
@@ -115,6 +115,7 @@ Public Class FileTests
         App.AllAnswered()
         Assert.Equal(3, Sys.Point)
         Assert.Equal(4000000000.0, Mr_Smith_common.frequency(2))
+        Assert.Equal(2500000000.0, Sys.CenterFrq)
         Assert.False(Mkr(0, 0).Check)
     End Sub
 

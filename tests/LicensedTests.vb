@@ -66,7 +66,7 @@ Public Class LicensedTests
         Assert.False(App.Main.Chart2ClipBoard.Enabled)
     End Sub
 
-    ''' <summary>Copy Marker puts the marker on the clipboard; Paste Marker makes a new one from it.</summary>
+    ''' <summary>Copy Marker puts the marker on the clipboard; Paste Marker makes a new one from it, and none from a header alone.</summary>
     <Fact>
     Public Sub CopyAndPasteMarker()
         App.Click(App.Main.M_marker, App.Main.CopyMarkerToolStripMenuItem)
@@ -75,6 +75,19 @@ Public Class LicensedTests
         Assert.Equal(1, LastMarker)
         Assert.Equal(-0.2, Mkr(0, 1).Re, 6)
         Assert.Equal(0.4, Mkr(0, 1).Im, 6)
+        ' A header and no rows, with or without a line break after it, is refused with the program's message.
+        PutCsv("frequency,R0,X0")
+        App.OnMessage()
+        App.Click(App.Main.M_marker, App.Main.MkrPasteMrSmith)
+        App.AllAnswered()
+        Assert.Equal(Msg.CripBoardErrMsg2, App.Messages.Last())
+        PutCsv("frequency,R0,X0" & vbLf)
+        App.OnMessage()
+        App.OnMessage()
+        App.Click(App.Main.M_marker, App.Main.MkrPasteMrSmith)
+        App.AllAnswered()
+        Assert.Equal(Msg.CripBoardErrMsg2, App.Messages.Last())
+        Assert.Equal(1, LastMarker)
     End Sub
 
     ''' <summary>Rows of frequency and two values from the clipboard, read in each of the four formats.</summary>
@@ -101,6 +114,11 @@ Public Class LicensedTests
         App.Click(App.Main.M_marker, App.Main.MkrPasteRjX)
         App.AllAnswered()
         Assert.Equal(4, LastMarker)
+        ' A last row with no line break after it is read as well.
+        PutCsv("1000000000,50,0")
+        App.Click(App.Main.M_marker, App.Main.MkrPasteRjX)
+        Assert.Equal(5, LastMarker)
+        Assert.Equal(0.0, App.Active().Re, 6)
     End Sub
 
     ''' <summary>
@@ -182,6 +200,16 @@ Public Class LicensedTests
         Assert.NotEqual("", App.Tool("xclip", "-selection clipboard -t BITMAP -o"))
         App.Click(App.Main.M_tool, App.Main.AllMarkers2ClipBoard)
         Assert.Contains("25", ClipboardCsv())
+        ' A normalised marker is copied as its value over Z0, 25+j25 Ω at 50 Ω as 0.5+j0.5.
+        Dim box As Point
+        App.Ui(Sub() box = App.Main.SelectNormarize.PointToScreen(New Point(6, App.Main.SelectNormarize.Height \ 2)))
+        App.Tool("xdotool", $"mousemove {box.X} {box.Y} click 1")
+        Dim limit = DateTime.Now.AddSeconds(5)
+        Do Until App.Active().Norm OrElse DateTime.Now > limit
+            Threading.Thread.Sleep(100)
+        Loop
+        App.Click(App.Main.M_tool, App.Main.AllMarkers2ClipBoard)
+        Assert.Contains(",0.5,0.5", ClipboardCsv())
         App.Click(App.Main.M_tool, App.Main.ActiveMarker2Clipboard)
         Assert.StartsWith("frequency", ClipboardCsv())
         App.Click(App.Main.M_tool, App.Main.OperationCoads2ClipBoard)

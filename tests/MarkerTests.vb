@@ -24,10 +24,17 @@ Public Class MarkerTests
         Assert.Equal(3, App.Main.MarkerList.Items.Count)
     End Sub
 
-    ''' <summary>A cancelled dialog adds no marker and the program goes on.</summary>
+    ''' <summary>
+    ''' A value that does not read as a number keeps the dialog open; a cancelled dialog adds no
+    ''' marker and the program goes on.
+    ''' </summary>
     <Fact>
     Public Sub CancelledMarkerDialogAddsNothing()
         App.OnDialog(Of SetMarker)(Sub(d)
+                                       d.ZRe.Text = "abc"
+                                       d.ZIm.Text = "0"
+                                       d.OK_button.PerformClick()
+                                       Assert.False(d.IsDisposed)
                                        d.Cansel_Button.PerformClick()
                                    End Sub)
         App.Click(App.Main.M_marker, App.Main.Pset_Z)
@@ -92,6 +99,18 @@ Public Class MarkerTests
         App.AllAnswered()
         Assert.Equal(0, LastMarker)
         Assert.Equal(1, App.Main.MarkerList.Items.Count)
+
+        ' A marker below the last one deleted: the freed last slot holds nothing for the next marker.
+        App.TypeMarker("100", "0", App.Main.Pset_Z)
+        App.Click(App.Main.M_Circle, App.Main.CircleConstR)
+        App.Ui(Sub() App.Main.MarkerList.SelectedIndex = 0)
+        App.OnMessage(DialogResult.OK)
+        App.Click(App.Main.M_marker, App.Main.EraseMarker)
+        App.AllAnswered()
+        Assert.True(CsrStatus(0).CsrConstR)
+        Assert.False(Mkr(0, 1).Check)
+        App.TypeMarker("25", "0", App.Main.Pset_Z)
+        Assert.False(CsrStatus(1).CsrConstR)
     End Sub
 
     ''' <summary>Choosing a line of the marker list makes that marker active; the frequency list likewise.</summary>

@@ -34,8 +34,8 @@ Public Class SettingsTests
     End Sub
 
     ''' <summary>
-    ''' Optional setting changes the chart radius; Default setting puts it back, with the default
-    ''' condition shown in the panel.
+    ''' Optional setting changes the chart radius and a colour; Default setting puts the radius back,
+    ''' with the default condition shown in the panel.
     ''' </summary>
     <Fact>
     Public Sub OptionalAndDefaultSetting()
@@ -47,12 +47,29 @@ Public Class SettingsTests
                                App.Type(d.ZoReal, "75")
                            End Sub)
         Dim radius = Mr_Smith_common.Scale.radius
+        Dim part = Function(d As Form_ColorSet, name As String) GetType(ColorDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d.ColorDialog1)
         App.OnDialog(Of Form_ColorSet)(Sub(d)
+                                           ' A colour picked; later colour dialogs, the same one last, cancelled after another colour was
+                                           ' chosen in them: the pick stays.
+                                           App.OnCommonDialog(Sub(c)
+                                                                  DirectCast(part(d, "selectedColorPanel"), Panel).BackColor = Color.Red
+                                                                  DirectCast(part(d, "okButton"), Button).PerformClick()
+                                                              End Sub)
+                                           d.CHG_Zchart.PerformClick()
+                                           For Each button In {d.CHG_Ychart, d.CHG_Zchart}
+                                               App.OnCommonDialog(Sub(c)
+                                                                      DirectCast(part(d, "selectedColorPanel"), Panel).BackColor = Color.Blue
+                                                                      DirectCast(part(d, "cancelButton"), Button).PerformClick()
+                                                                  End Sub)
+                                               button.PerformClick()
+                                           Next
                                            App.Type(d.RadiusOfSmith, "0.5")
                                            d.OK_Button.PerformClick()
                                        End Sub)
         App.Click(App.Main.M_tool, App.Main.FontAndColorsToolStripMenuItem)
         App.AllAnswered()
+        Assert.Equal(Color.Red.ToArgb(), Plot_Graph.color21.ToArgb())
+        Assert.Equal(Color.DarkOrange.ToArgb(), Plot_Graph.color22.ToArgb())
         Assert.Equal(0.5, SmithChartR)
         Threading.Thread.Sleep(500)
         App.Ui(Sub() Return)
