@@ -33,23 +33,16 @@ Public Class Rotation
     Friend Function CounterConst(Re As Boolean) As Double
         Dim UTL2 As New UTL2
 
-        Const SerialR As Integer = 4
-        Const SerialY As Integer = 5
-        Const Parallel_jB As Integer = 14
-        Const Parallel_R As Integer = 15
-        Const SerialLN As Integer = 21
-        Const SerialLnp As Integer = 22
-        Const SerialLNW As Integer = 23
 
         Dim lam As Double
 
 
         Select Case (Mr_Smith_common.ParamRotate.Mode)
-            Case SerialR, Parallel_R
+            Case opSerialX, opPararelZ
                 CounterConst = Mr_Smith_common.Zo.Re / 10
-            Case Parallel_jB, SerialY
+            Case opPararelX, opSerialY
                 CounterConst = 1 / Mr_Smith_common.Zo.Re / 10
-            Case SerialLN
+            Case opConnTL_m
                 If (Re) Then
                     CounterConst = Mr_Smith_common.Zo.Re / 10
                 Else
@@ -57,14 +50,14 @@ Public Class Rotation
                     ' The step is a thousandth of Lamda2 at the centre frequency.
                     CounterConst = UTL2.Lamda2(lam) / 1000
                 End If
-            Case SerialLnp
+            Case opConnTL_l
                 If (Re) Then
                     CounterConst = Mr_Smith_common.Zo.Re / 10
                 Else
                     CounterConst = 0.005
                 End If
 
-            Case SerialLNW
+            Case opConnTL_d
                 If (Re) Then
                     CounterConst = Mr_Smith_common.Zo.Re / 10
                 Else
@@ -385,39 +378,19 @@ Public Class Rotation
         Dim MODE As Integer
 
 
-        Const SerialR As Integer = 4
-        Const SerialZ As Integer = 6
-
-        Const SerialX As Integer = 2
-        Const SerialXc As Integer = 3
-
-        Const ParallelB As Integer = 14
-        Const ParallelG As Integer = 11
-        Const ParallelZ As Integer = 15
-
-        Const ParallelL As Integer = 13
-        Const ParallelC As Integer = 12
-        Const ParallelR As Integer = 1
-
-        Const Sline As Integer = 22
-        Const Sline_loss As Integer = 21
-        Const SlineW As Integer = 23
-
-        Const SCIRCLE As Integer = 5
-        Const PCIRCLE As Integer = 16
 
         ' MODE chooses how LoadMarker returns the marker: 1 for admittance (parallel modes), 0 for
         ' impedance. A mode not listed here loads as impedance.
         Select Case (Mr_Smith_common.ParamRotate.Mode)
-            Case Sline, Sline_loss, SlineW, SCIRCLE
+            Case opConnTL_l, opConnTL_m, opConnTL_d, opSerialY
                 MODE = 0
                 ' Line modes start each point with the system Zo as the line impedance, with its
                 ' imaginary part cleared.
                 Mr_Smith_common.Tmp(2) = Mr_Smith_common.Zo
                 Mr_Smith_common.Tmp(2).Im = 0
-            Case ParallelB, ParallelG, ParallelC, ParallelL, ParallelZ, PCIRCLE
+            Case opPararelX, opPararelR, opPararelL, opPararelC, opPararelZ, opPararelIM
                 MODE = 1
-            Case SerialR, SerialX, SerialXc, ParallelR, SerialZ
+            Case opSerialX, opSerialL, opSerialC, opSerialR, opSerialIM
                 MODE = 0
 
         End Select
@@ -638,26 +611,6 @@ Public Class Rotation
 
 
     Friend Sub SetRotateDraw(ByRef PlotAria As Bitmap)
-        Const SerialR As Integer = 4
-        Const SerialY As Integer = 5
-        Const SerialZ As Integer = 6
-
-        Const SerialX As Integer = 2
-        Const SerialXc As Integer = 3
-
-        Const ParallelB As Integer = 14
-        Const ParallelG As Integer = 11
-        Const ParallelZ As Integer = 15
-
-        Const ParallelL As Integer = 13
-        Const ParallelC As Integer = 12
-        Const ParallelR As Integer = 1
-
-        Const Sline As Integer = 22
-        Const Sline_loss As Integer = 21
-        Const SlineW As Integer = 23
-
-        Const PCIRCLE As Integer = 16
 
         Dim i As Integer
         Dim F As Double
@@ -685,35 +638,35 @@ Public Class Rotation
                 InitTmp(i)
 
                 Select Case (Mr_Smith_common.ParamRotate.Mode)
-                    Case SerialR
+                    Case opSerialX
                         Im = Mr_Smith_common.Tmp(0).Im + UTL1.KMG(.Elvalue, Nothing)
                         DrawSerial_jX(c, PlotAria, Im)
-                    Case SerialXc
+                    Case opSerialC
                         ' The reactance depends on F, so each point gets its own shift for the
                         ' same part value.
                         Im = Mr_Smith_common.Tmp(0).Im + Smith.Xc_Bl(F, UTL1.KMG(.Elvalue, Nothing))
                         DrawSerial_jX(c, PlotAria, Im)
-                    Case SerialX
+                    Case opSerialL
                         Im = Mr_Smith_common.Tmp(0).Im + Smith.Xl_Bc(F, UTL1.KMG(.Elvalue, Nothing))
                         DrawSerial_jX(c, PlotAria, Im)
-                    Case ParallelR
+                    Case opSerialR
                         Re = Mr_Smith_common.Tmp(0).Re + UTL1.KMG(.Elvalue, Nothing)
                         DrawSerial_R(c, PlotAria, Re)
-                    Case ParallelL
+                    Case opPararelC
                         Im = Mr_Smith_common.Tmp(0).Im + Smith.Xl_Bc(F, UTL1.KMG(.Elvalue, Nothing))
                         DrawParallel_jB(c, PlotAria, Im)
-                    Case ParallelC
+                    Case opPararelL
                         Im = Mr_Smith_common.Tmp(0).Im + Smith.Xc_Bl(F, UTL1.KMG(.Elvalue, Nothing))
                         DrawParallel_jB(c, PlotAria, Im)
-                    Case ParallelG
+                    Case opPararelR
                         ' The entered resistance is added as conductance 1/R. For example, 50 Ω
                         ' adds 0.02 S.
                         Re = Mr_Smith_common.Tmp(0).Re + 1 / (UTL1.KMG(.Elvalue, Nothing))
                         DrawParallel_R(c, PlotAria, Re)
-                    Case ParallelB
+                    Case opPararelX
                         Im = Mr_Smith_common.Tmp(0).Im + UTL1.KMG(.Elvalue, Nothing)
                         DrawParallel_jB(c, PlotAria, Im)
-                    Case SerialY
+                    Case opSerialY
                         ' The entered pair goes through YtoZ before being added in series to the
                         ' impedance-form Tmp(0).
                         Smith.YtoZ(UTL1.KMG(.Elvalue, Nothing), UTL1.KMG(.Elvalue2, Nothing), Temp, Temp2)
@@ -721,7 +674,7 @@ Public Class Rotation
                         Im = Mr_Smith_common.Tmp(0).Im + Temp2
                         DrawSerial_Z(c, PlotAria, Re, Im)
 
-                    Case SerialZ
+                    Case opSerialIM
                         ' This reads this point's entry in Rotation.Tmp, not the scratch
                         ' Mr_Smith_common.Tmp. It holds what the end of this loop stored for point
                         ' i on an earlier pass, and only changes at the end of this iteration.
@@ -730,7 +683,7 @@ Public Class Rotation
 
                         Im = Mr_Smith_common.Tmp(0).Im + Temp2
                         DrawSerial_Z(c, PlotAria, Re, Im)
-                    Case ParallelZ
+                    Case opPararelZ
                         ' The entered pair goes through YtoZ before being added to the
                         ' admittance-form Tmp(0).
                         Smith.YtoZ(UTL1.KMG(.Elvalue, Nothing), UTL1.KMG(.Elvalue2, Nothing), X, Y)
@@ -740,8 +693,8 @@ Public Class Rotation
                         DrawParallel_Y(c, PlotAria, Re, Im)
 
 
-                    Case PCIRCLE
-                        ' Same source as SerialZ. The value from GammatoZ goes through YtoZ before
+                    Case opPararelIM
+                        ' Same source as opSerialIM. The value from GammatoZ goes through YtoZ before
                         ' it is added to the admittance-form Tmp(0).
                         Smith.GammatoZ(Tmp(i).Re, Tmp(i).Im, Temp, Temp2)
                         Smith.YtoZ(Temp, Temp2, X, Y)
@@ -750,12 +703,12 @@ Public Class Rotation
 
                         DrawParallel_Y(c, PlotAria, Re, Im)
 
-                    Case Sline_loss
+                    Case opConnTL_m
                         DrawExtention(c, PlotAria, F)
 
-                    Case Sline
+                    Case opConnTL_l
                         DrawExtentionW(c, PlotAria, F)
-                    Case SlineW
+                    Case opConnTL_d
                         DrawExtentionP(c, PlotAria, F)
                 End Select
                 ' Each point's result is kept in Rotation.Tmp(i), which RotateMkrSet* later saves

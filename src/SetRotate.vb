@@ -25,14 +25,6 @@ Public Class SetRotate
         Dim val As Double
         Dim sts As Boolean
 
-        Const PARALLEL_R As Integer = 4
-        Const PARALLEL_RX As Integer = 14
-        Const PARALLEL_L As Integer = 3
-        Const PARALLEL_C As Integer = 13
-        Const PARALLEL_LC As Integer = 12
-        Const SERIAL_R As Integer = 2
-        Const SERIAL_L As Integer = 1
-        Const SERIAL_C As Integer = 11
 
         ' KMG accepts SI prefixes. sts True means the text could not be parsed, and then nothing
         ' is applied, FragR stays unchanged and nothing is redrawn.
@@ -47,10 +39,10 @@ Public Class SetRotate
             Select Case ParamRotate.Mode
                 ' Modes 4 and 14 accept negative values, matching the linear bar that runs from
                 ' -10000 to 10000.
-                Case PARALLEL_R, PARALLEL_RX
+                Case opSerialX, opPararelX
 
                 ' In the other modes a negative value becomes "0" and is still applied below.
-                Case PARALLEL_L, PARALLEL_C, SERIAL_R, SERIAL_L, SERIAL_C, PARALLEL_LC
+                Case opSerialC, opPararelC, opSerialL, opSerialR, opPararelR, opPararelL
                     'エラーであることを表示
                     If val < 0 Then Beep() : ElementValue.Text = "0"
 
@@ -80,14 +72,6 @@ Public Class SetRotate
         Dim mkr As New Mr_Smith_Marker
         Dim bf As New Mr_Smith
 
-        Const PARALLEL_R As Integer = 4
-        Const PARALLEL_RX As Integer = 14
-        Const PARALLEL_L As Integer = 3
-        Const PARALLEL_C As Integer = 13
-        Const PARALLEL_LC As Integer = 12
-        Const SERIAL_R As Integer = 2
-        Const SERIAL_L As Integer = 1
-        Const SERIAL_C As Integer = 11
         Dim Idx As Integer
         Dim act As Boolean
 
@@ -112,21 +96,21 @@ Public Class SetRotate
                         Select Case ParamRotate.Mode
                             ' One marker is created for each of the Sys.Point points, and act is
                             ' True only at Active_frq.
-                            Case PARALLEL_R
+                            Case opSerialX
                                 rot.RotateNewMarkerSX(act, Idx)
-                            Case PARALLEL_RX
+                            Case opPararelX
                                 rot.RotateNewMarkerPX(act, Idx)
-                            Case PARALLEL_L
+                            Case opSerialC
                                 rot.RotateNewMarkerSC(act, Idx)
-                            Case PARALLEL_C
+                            Case opPararelC
                                 rot.RotateNewMarkerPC(act, Idx)
-                            Case PARALLEL_LC
+                            Case opPararelL
                                 rot.RotateNewMarkerPL(act, Idx)
-                            Case SERIAL_R
+                            Case opSerialL
                                 rot.RotateNewMarkerSL(act, Idx)
-                            Case SERIAL_L
+                            Case opSerialR
                                 rot.RotateNewMarkerSR(act, Idx)
-                            Case SERIAL_C
+                            Case opPararelR
                                 rot.RotateNewMarkerPR(act, Idx)
                         End Select
                     Next
@@ -396,28 +380,20 @@ Public Class SetRotate
         Dim wk_elvalue As String
         Dim val_scr As Integer
 
-        Const PARALLEL_R As Integer = 4
-        Const PARALLEL_RX As Integer = 14
-        Const PARALLEL_L As Integer = 3
-        Const PARALLEL_C As Integer = 13
-        Const PARALLEL_LC As Integer = 12
-        Const SERIAL_R As Integer = 2
-        Const SERIAL_L As Integer = 1
-        Const SERIAL_C As Integer = 11
 
         wk_elvalue = ElementValue.Text
 
         Select Case ParamRotate.Mode
-            Case PARALLEL_R, PARALLEL_RX
+            Case opSerialX, opPararelX
                 rot.SetCountSTD(wk_elvalue, val_scr)
 
-            Case SERIAL_R
+            Case opSerialL
                 rot.SetCountLC(wk_elvalue, val_scr)
 
-            Case PARALLEL_L, PARALLEL_C, PARALLEL_LC
+            Case opSerialC, opPararelC, opPararelL
                 rot.SetCountLC(wk_elvalue, val_scr)
 
-            Case SERIAL_L, SERIAL_C
+            Case opSerialR, opPararelR
                 rot.SetCountR(wk_elvalue, val_scr)
 
         End Select
@@ -454,14 +430,6 @@ Public Class SetRotate
         ' only when FragR is True.
         ParamRotate.FragR = False
 
-        Const PARALLEL_R As Integer = 4
-        Const PARALLEL_RX As Integer = 14
-        Const PARALLEL_L As Integer = 3
-        Const PARALLEL_C As Integer = 13
-        Const PARALLEL_LC As Integer = 12
-        Const SERIAL_R As Integer = 2
-        Const SERIAL_L As Integer = 1
-        Const SERIAL_C As Integer = 11
 
         ' VScrollを初期化
         Select Case ParamRotate.Mode
@@ -469,28 +437,28 @@ Public Class SetRotate
             ' SetButton_Click and CloseButton_Click, so a change to one mode must be made in all
             ' five. Mode 4 uses the linear bar with the jX texts, and mode 2 uses the E12R bar
             ' with the L texts.
-            Case PARALLEL_R
+            Case opSerialX
                 InitScrollX()
                 InitRotateFormSX()
-            Case PARALLEL_RX
+            Case opPararelX
                 InitScrollX()
                 InitRotateFormPX()
-            Case PARALLEL_L
+            Case opSerialC
                 InitScrollE12LC()
                 InitRotateFormSC()
-            Case SERIAL_R
+            Case opSerialL
                 InitScrollE12R()
                 InitRotateFormSL()
-            Case SERIAL_L
+            Case opSerialR
                 InitScrollE12R()
                 InitRotateFormSR()
-            Case PARALLEL_C
+            Case opPararelC
                 InitScrollE12LC()
                 InitRotateFormPC()
-            Case PARALLEL_LC
+            Case opPararelL
                 InitScrollE12R()
                 InitRotateFormPL()
-            Case SERIAL_C
+            Case opPararelR
                 InitScrollE12R()
                 InitRotateFormPR()
         End Select
@@ -508,14 +476,6 @@ Public Class SetRotate
         Dim val_scr As Integer
 
 
-        Const PARALLEL_R As Integer = 4
-        Const PARALLEL_RX As Integer = 14
-        Const PARALLEL_L As Integer = 3
-        Const PARALLEL_C As Integer = 13
-        Const PARALLEL_LC As Integer = 12
-        Const SERIAL_R As Integer = 2
-        Const SERIAL_L As Integer = 1
-        Const SERIAL_C As Integer = 11
 
         ' Frag is False only while this handler rewrites the text, and is back to True on exit.
         ParamRotate.Frag = False
@@ -524,17 +484,17 @@ Public Class SetRotate
         val_scr = swt.InvScroll(e.NewValue, VScroll1.Maximum, VScroll1.Minimum)
 
         Select Case ParamRotate.Mode
-            Case PARALLEL_R, PARALLEL_RX
+            Case opSerialX, opPararelX
                 'GMK単位に変換してから表示
                 val_incR = rot.CounterConst(1)
                 ElementValue.Text = utl.GMK(val_scr * val_incR)
 
-            Case PARALLEL_L, PARALLEL_C, SERIAL_R, PARALLEL_LC
+            Case opSerialC, opPararelC, opSerialL, opPararelL
                 'CのGMK単位に変換してから表示
                 rot.GenelateLCValue(val_scr, val_inc)
                 ElementValue.Text = utl.GMK(val_inc)
 
-            Case SERIAL_L, SERIAL_C
+            Case opSerialR, opPararelR
                 rot.GenelateRValue(val_scr, val_incR)
                 ElementValue.Text = utl.GMK(val_incR)
 

@@ -178,8 +178,6 @@ Public Class SetRotate2
         Dim pt As Integer
         Dim fragA As Boolean
 
-        Dim sm1 As Integer = 5        ' シリーズ (Y)
-        Dim sm2 As Integer = 15       ' PARALLEL (Z)
         '***************************************************************************
         '   ダイアログのクローズボタンがクリックされたとき
         '   マーカの追加とプロット
@@ -203,9 +201,9 @@ Public Class SetRotate2
                     ' Mode 5 is series Y and mode 15 is parallel Z. Any other mode creates no
                     ' marker for a point.
                     Select Case ParamRotate.Mode
-                        Case sm1
+                        Case opSerialY
                             Call r_rote.RotateNewMarkerSY(fragA, pt)
-                        Case sm2
+                        Case opPararelZ
                             Call r_rote.RotateNewMarkerPZ(fragA, pt)
                     End Select
                 Next pt

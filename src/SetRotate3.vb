@@ -4,9 +4,6 @@ Public Class SetRotate3
 
         ' These mode codes are repeated in SetButton_Click, CloseButton_Click, ResetScrollLn and
         ' VScroll2_Scroll and must stay the same in all of them.
-        Const DEF_LN As Integer = 21
-        Const DEF_LNw As Integer = 22
-        Const DEF_LNp As Integer = 23
 
         'フォーム初期化
         Text = Strings.Left(Mr_Smith_common.ParamRotate.Title, Mr_Smith_common.ParamRotate.LenTitle)
@@ -27,7 +24,7 @@ Public Class SetRotate3
         ' This Select runs after SetMsg, which fills the Msg strings used here and sets the metre
         ' tooltips; each case then replaces the tooltips for its own mode.
         Select Case Mr_Smith_common.ParamRotate.Mode
-            Case DEF_LN              'ZL/LNの時
+            Case opConnTL_m              'ZL/LNの時
                 SetEp.Visible = True
                 Ep.Text = CStr(Mr_Smith_common.Ep)
                 Unit.Text = "m"
@@ -36,7 +33,7 @@ Public Class SetRotate3
                 ToolTip1.SetToolTip(VScroll1, Mr_Smith_common.Msg.ToolTipVscrollZL)
                 ToolTip1.SetToolTip(VScroll2, Mr_Smith_common.Msg.ToolTipVscrollLm)
                 InitScrollLN()
-            Case DEF_LNw             'ZL/LNwの時
+            Case opConnTL_l             'ZL/LNwの時
                 SetEp.Visible = False
                 Unit.Text = "λ"
                 ToolTip1.SetToolTip(ElementValueZL, Mr_Smith_common.Msg.ToolTipSPLNZL)
@@ -44,7 +41,7 @@ Public Class SetRotate3
                 ToolTip1.SetToolTip(VScroll1, Mr_Smith_common.Msg.ToolTipVscrollZL)
                 ToolTip1.SetToolTip(VScroll2, Mr_Smith_common.Msg.ToolTipVscrollLw)
                 InitScrollLNw()
-            Case DEF_LNp             'ZL/LNpの時
+            Case opConnTL_d             'ZL/LNpの時
                 SetEp.Visible = False
                 Unit.Text = "deg"
                 ToolTip1.SetToolTip(ElementValueZL, Mr_Smith_common.Msg.ToolTipSPLNZL)
@@ -78,9 +75,6 @@ Public Class SetRotate3
         Dim UTL As New UTL1
         Dim MSCN As New Mr_Smith_common
 
-        Const DEF_LN As Integer = 21
-        Const DEF_LNw As Integer = 22
-        Const DEF_LNp As Integer = 23
 
         Dim SPTF1 As Boolean, Real As Double, KMG As String, j As Integer
         Dim SPTF2 As Boolean, Im As Double
@@ -104,9 +98,9 @@ Public Class SetRotate3
             Select Case Mr_Smith_common.ParamRotate.Mode
                 ' Lengths in metres and wavelengths are not clamped; only the degree mode is
                 ' limited to -180..180.
-                Case DEF_LN, DEF_LNw     'ZL/LNの時
+                Case opConnTL_m, opConnTL_l     'ZL/LNの時
 
-                Case DEF_LNp             'ZL/LNpの時
+                Case opConnTL_d             'ZL/LNpの時
                     If Im < -180 Then
                         ElementValueLn.Text = UTL.GMK(-180)
                         VScroll2.Value = MSCN.InvScroll(-180, CInt(VScroll2.Maximum), CInt(VScroll2.Minimum))
@@ -141,9 +135,6 @@ Public Class SetRotate3
         Dim MkrComn As New Mr_Smith_Marker
         Dim Msm As New Mr_Smith
 
-        Const DEF_LN As Integer = 21
-        Const DEF_LNw As Integer = 22
-        Const DEF_LNp As Integer = 23
 
         If Mr_Smith_common.ParamRotate.FragR Then
             ' New markers are added only after Set has run (FragR True) and the two Tmp entries
@@ -159,11 +150,11 @@ Public Class SetRotate3
                 For i As Integer = 0 To Mr_Smith_common.Sys.Point - 1
                     If Not i = Mr_Smith_common.Active_frq Then AF = False Else AF = True
                     Select Case Mr_Smith_common.ParamRotate.Mode
-                        Case DEF_LN      'ZL/LNの時
+                        Case opConnTL_m      'ZL/LNの時
                             RM.RotateNewMarkerLN(AF, CShort(i))
-                        Case DEF_LNw     'ZL/LNwの時
+                        Case opConnTL_l     'ZL/LNwの時
                             RM.RotateNewMarkerLNW(AF, CShort(i))
-                        Case DEF_LNp     'ZL/LNpの時
+                        Case opConnTL_d     'ZL/LNpの時
                             RM.RotateNewMarkerLNP(AF, CShort(i))
                     End Select
                 Next
@@ -281,18 +272,15 @@ Public Class SetRotate3
         Dim UTL As New UTL1
         Dim tmp As String, i As Integer, d As Double
 
-        Const DEF_LN As Integer = 21
-        Const DEF_LNw As Integer = 22
-        Const DEF_LNp As Integer = 23
 
         tmp = ElementValueLn.Text
         Select Case Mr_Smith_common.ParamRotate.Mode
 
-            Case DEF_LN      'ZL/LNの時
+            Case opConnTL_m      'ZL/LNの時
                 RM.SetCountLn(tmp, d)
-            Case DEF_LNw     'ZL/LNwの時
+            Case opConnTL_l     'ZL/LNwの時
                 RM.SetCountLnw(tmp, d)
-            Case DEF_LNp     'ZL/LNpの時
+            Case opConnTL_d     'ZL/LNpの時
                 RM.SetCountLnp(tmp, d)
         End Select
 
@@ -338,17 +326,14 @@ Public Class SetRotate3
         Dim i As Integer, d As Double
         Dim u As String, UTL As New UTL1
 
-        Const DEF_LN As Integer = 21
-        Const DEF_LNw As Integer = 22
-        Const DEF_LNp As Integer = 23
 
         Mr_Smith_common.ParamRotate.Frag = False
 
         i = MSCN.InvScroll(e.NewValue, VScroll2.Maximum, VScroll2.Minimum)
         Select Case Mr_Smith_common.ParamRotate.Mode
-            Case DEF_LN, DEF_LNw  'ZL/LNの時
+            Case opConnTL_m, opConnTL_l  'ZL/LNの時
 
-            Case DEF_LNp         'ZL/LNpの時
+            Case opConnTL_d         'ZL/LNpの時
                 ' In degree mode the count is held within ±180, and e.NewValue is also set so the
                 ' bar stops at that limit.
                 If i < -180 Then
