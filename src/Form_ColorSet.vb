@@ -94,9 +94,7 @@ Public Class Form_ColorSet
         Mr_Smith_common.Sys.English = SelectedEnglish.Checked
         ' Radius clamp: "0.05" or "-1" gives 0.1, "2.5" gives 2, text that does not parse gives 0.9.
         Dim tmpRvalue As Single
-        Dim dummy As Boolean
-        dummy = Single.TryParse(RadiusOfSmith.Text, tmpRvalue)
-        If dummy Then
+        If Single.TryParse(RadiusOfSmith.Text, tmpRvalue) Then
             If tmpRvalue < 0.1 Then
                 Mr_Smith_common.SmithChartR = 0.1
             ElseIf tmpRvalue > 2 Then

@@ -12,8 +12,8 @@ Public Class Form_FileTypeDialog
         MarkerTypeReIm.Checked = True
         MarkerTypeRjX.Checked = False
         MarkerTypeMagPhs.Checked = False
-        ' mkTp holds 3 from load until OK replaces it.
-        mkTp = 3
+        ' mkTp holds mkG (Re+Im) from load until OK replaces it.
+        mkTp = mkG
         SetMsg()
     End Sub
     Private Sub SetMsg()
@@ -29,13 +29,13 @@ Public Class Form_FileTypeDialog
     End Sub
     Private Sub OKbutton_Click(sender As Object, e As EventArgs) Handles OKbutton.Click
         If MarkerTypeReIm.Checked = True Then
-            mkTp = ImportMrPmType.ReIm
+            mkTp = mkG
         ElseIf MarkerTypeRjX.Checked = True Then
-            mkTp = ImportMrPmType.RjX
+            mkTp = mkZ
         ElseIf MarkerTypeMagPhs.Checked = True Then
-            mkTp = ImportMrPmType.MagPhs
+            mkTp = mkS
         Else
-            mkTp = ImportMrPmType.ReIm
+            mkTp = mkG
         End If
         Me.Dispose()
     End Sub

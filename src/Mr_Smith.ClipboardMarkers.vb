@@ -373,16 +373,16 @@ Partial Friend Class Mr_Smith
 
         ' The CSV format is supplied as a byte stream in Encoding.Default, the system ANSI code
         ' page on .NET Framework. Characters outside that code page do not survive.
-        Dim obj As New DataObject
+        Dim dataObj As New DataObject
 
         'set csv format data
-        obj.SetData(DataFormats.CommaSeparatedValue, ms)
+        dataObj.SetData(DataFormats.CommaSeparatedValue, ms)
 
         'set text (Tsv)
-        obj.SetData(DataFormats.Text, Cord_str_Tsv)
+        dataObj.SetData(DataFormats.Text, Cord_str_Tsv)
 
         ' Without the copy flag the data is not kept on the clipboard once the application exits.
-        Clipboard.SetDataObject(obj)
+        Clipboard.SetDataObject(dataObj)
 
 
     End Function

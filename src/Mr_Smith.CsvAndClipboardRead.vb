@@ -309,9 +309,9 @@ Private Function LoadMkrCsv(ByVal tp As Integer) As Boolean
                 Input(1, Re)
                 Input(1, Im)
                 Select Case tp
-                    Case MkrType.AdmIdx
+                    Case mkS
                         cmn.XY(Re, Im, Xpp, Ypp)
-                    Case MkrType.ADMIT
+                    Case mkG
                         Xpp = Re
                         Ypp = Im
                     Case Else
@@ -352,7 +352,7 @@ Private Function LoadMkrCsv(ByVal tp As Integer) As Boolean
             LastMarker = 0
             With MkrSetSts
                 .Clear = False
-                .Command = Cmd.Non
+                .Command = 0
                 .EndStatus = True
                 .FirstClick = False
                 .MarkerType = tp
@@ -391,7 +391,7 @@ Private Sub ImportCsrMain(ByVal tp As Integer)
             If LastCursor = 0 Then
                 ' An empty list is LastCursor = 0 with slot 0 at NOP, and that slot is reused
                 ' instead of appending.
-                If (CsrRec(0).Operation = Operation.NOP) Then
+                If (CsrRec(0).Operation = 0) Then
                     i = LastCursor
                 Else
                     LastCursor += 1
@@ -404,7 +404,7 @@ Private Sub ImportCsrMain(ByVal tp As Integer)
             LastCsrTable += 1
             t = LastCsrTable
             With CsrRec(i)
-                .Operation = Operation.LdCsr
+                .Operation = CsrIpt
                 .Operand.Re = t
                 .MkrNum = 255
             End With
@@ -422,7 +422,7 @@ Private Sub ImportCsrMain(ByVal tp As Integer)
                 ' counter is rolled back only for a slot other than 0; a NOP slot 0 is reused by the
                 ' next import.
                 With CsrRec(i)
-                    .Operation = Operation.NOP
+                    .Operation = 0
                     .Operand.Re = 0
                     .MkrNum = 0
                 End With
@@ -464,9 +464,9 @@ Private Function LoadCsrCsv(ByVal tp As Integer, ByVal i As Integer) As Boolean
         Input(1, Re)
         Input(1, Im)
         Select Case tp
-            Case MkrType.AdmIdx
+            Case mkS
                 cmn.XY(Re, Im, Xpp, Ypp)
-            Case MkrType.ADMIT
+            Case mkG
                 Xpp = Re
                 Ypp = Im
             Case Else

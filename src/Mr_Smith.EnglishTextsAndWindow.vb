@@ -555,7 +555,7 @@ Partial Class Mr_Smith
     Friend Sub DrawChart()
         Dim DrwCht As New Draw_Chart
         Select Case Sys.ChartType
-            Case SmthChart.ChartZ
+            Case chZ
                 Z_chart.Checked = True
                 ImpedanceChartToolStripMenuItem.Checked = True
                 Y_chart.Checked = False
@@ -564,7 +564,7 @@ Partial Class Mr_Smith
                 ImmitanceChartToolStripMenuItem.Checked = False
                 DrwCht.DrawChartZ()
 
-            Case SmthChart.CharY
+            Case chY
                 Z_chart.Checked = False
                 ImpedanceChartToolStripMenuItem.Checked = False
                 Y_chart.Checked = True
@@ -573,7 +573,7 @@ Partial Class Mr_Smith
                 ImmitanceChartToolStripMenuItem.Checked = False
                 DrwCht.DrawChartY()
 
-            Case SmthChart.ChartI
+            Case chI
                 Z_chart.Checked = False
                 ImpedanceChartToolStripMenuItem.Checked = False
                 Y_chart.Checked = False

@@ -205,9 +205,9 @@ Partial Class Mr_Smith
                 ParamRotate.ELvalIm = TempMkr(idx, MaxIndex).Im
                 ' With any other rotation mode, no point is placed.
                 Select Case ParamRotate.Mode
-                    Case ROT.SZ_Tp
+                    Case opSerialIM
                         rota.RotateNewMarkerSZ(fst, idx, Operand)
-                    Case ROT.PI_Tp
+                    Case opPararelIM
                         rota.RotateNewMarkerPI(fst, idx, Operand)
                 End Select
             Next
@@ -222,7 +222,7 @@ Partial Class Mr_Smith
         Dim isNormarised As Double
 
         Select Case Fmode
-            Case GUI.SMTfmt
+            Case ClipboardFormat.SMTfmt
                 If Sys.Point <> NewMarker.LastFrq Then
                     DskErrMsg(Msg.LoadMkrErrMsg8, Msg.LoadMkrErrMsg3)
                     ret = False
@@ -239,7 +239,7 @@ Partial Class Mr_Smith
                         End If
                     Next
                 End If
-            Case GUI.VNAfmt
+            Case ClipboardFormat.VNAfmt
                 ' LastFrq is the number of rows read. VNA format replaces the whole current
                 ' sweep with the pasted frequencies.
                 Sys.Point = NewMarker.LastFrq
@@ -319,9 +319,9 @@ Partial Class Mr_Smith
                 ParamRotate.ELvalRe = Rotation.Tmp(idx).Re
                 ParamRotate.ELvalIm = Rotation.Tmp(idx).Im
                 Select Case ParamRotate.Mode
-                    Case ROT.SZ_Tp
+                    Case opSerialIM
                         rota.RotateNewMarkerSZ(fst, idx, Operand)
-                    Case ROT.PI_Tp
+                    Case opPararelIM
                         rota.RotateNewMarkerPI(fst, idx, Operand)
                 End Select
             Next
@@ -427,7 +427,6 @@ L1:
         Dim m As Short = MaxPoint, l As Short
         Dim util As New UTL1()
         Dim mc As New Mr_Smith_common
-        Dim flag As Boolean
 
         ErrMsg = Msg.LoadMkrErrMsg1
         On Error GoTo L1
@@ -478,12 +477,12 @@ L1:
                         ' XY, RTx is reflection taken as is, and ZTz is impedance converted to
                         ' reflection.
                         Select Case Tp
-                            Case GUI.CTy
+                            Case mkS
                                 mc.XY(Re0, Im0, tmpR, tmpX)
-                            Case GUI.RTx
+                            Case mkG
                                 tmpR = Re0
                                 tmpX = Im0
-                            Case GUI.ZTz
+                            Case mkZ
                                 ' A resistance that ValChk rejects becomes 1e-12 before the
                                 ' conversion to reflection.
                                 If Not util.ValChk(Re0) Then
@@ -524,8 +523,7 @@ L1:
                     frequency(l) = Mkr(l, 0).frq
                     If Fchk Then
                         ErrMsg = Msg.LoadMkrErrMsg6
-                        flag = Chk_equal_data(frequency(l), Mr_Smith_common.frequency(l))
-                        If Not flag Then GoTo L1
+                        If Not Chk_equal_data(frequency(l), Mr_Smith_common.frequency(l)) Then GoTo L1
                     End If
                 Next
                 ErrMsg = Msg.LoadMkrErrMsg1

@@ -544,7 +544,7 @@ Partial Class Mr_Smith
             JobName = OpenFileDialog1.FileName
             ' If LoadMkrSmt returns False, Scrn.Init stays False and the title, marker list, chart
             ' and menus are left as they were.
-            If LoadMkrSmt(MkrType.CSV_MRSMITH_MRK) = True Then
+            If LoadMkrSmt(0) = True Then
                 Me.Text = Sys.Title + " [" + JobName + "]"          '< 20170420
                 Markers.Visible = False
                 MarkerType.Visible = False

@@ -119,8 +119,8 @@ Partial Friend Class Mr_Smith
                         Write(1, CsrRec(j).Operation)
 
                         ' The cursor table is written only when at least one cursor, including the
-                        ' last one, has operation MkrMthd.NULL.
-                        If CsrRec(j).Operation = MkrMthd.NULL Then TranWr = True
+                        ' last one, has operation CsrIpt.
+                        If CsrRec(j).Operation = CsrIpt Then TranWr = True
                     Next j
                 End If
 
@@ -133,7 +133,7 @@ Partial Friend Class Mr_Smith
                 'データにする場合はSTRファンクションに掛ける　変換の必要なし
                 WriteLine(1, CsrRec(LastCsrNum).Operation)
 
-                If CsrRec(LastCsrNum).Operation = MkrMthd.NULL Then TranWr = True
+                If CsrRec(LastCsrNum).Operation = CsrIpt Then TranWr = True
 
 
                 If TranWr = True Then
@@ -179,7 +179,7 @@ Partial Friend Class Mr_Smith
 
                         Write(1, CsrRec(j).OperandTxt)
 
-                        If CsrRec(j).Operation = MkrMthd.NULL Then TranWr = True
+                        If CsrRec(j).Operation = CsrIpt Then TranWr = True
                     Next j
                 End If
 
@@ -198,7 +198,7 @@ Partial Friend Class Mr_Smith
 
                 WriteLine(1, CsrRec(LastCsrNum).OperandTxt)
 
-                If CsrRec(LastCsrNum).Operation = MkrMthd.NULL Then TranWr = True
+                If CsrRec(LastCsrNum).Operation = CsrIpt Then TranWr = True
 
                 '2013.4.5 カーソルステータスはカーソルの数だけ必要
                 For j = 0 To LastMkrNum

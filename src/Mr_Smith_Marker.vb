@@ -60,13 +60,13 @@ Public Class Mr_Smith_Marker
         ' one cut before, drop by one to match the new numbering.
         For m As Integer = 0 To LastMarker
             For nfrq As Integer = 0 To Sys.Point - 1
-                Dim num = Mkr(nfrq, m).Operand
-                If num = ActiveMarker Then
+                Dim OperandMkr = Mkr(nfrq, m).Operand
+                If OperandMkr = ActiveMarker Then
                     Mkr(nfrq, m).Operand = &HFF
                     Mkr(nfrq, m).Operation = 0
                     Mkr(nfrq, m).Txt = Txt
                     Mkr(nfrq, m).LenTxt = Len(Mkr(nfrq, m).Txt)
-                ElseIf num > ActiveMarker AndAlso num <> &HFF Then
+                ElseIf OperandMkr > ActiveMarker AndAlso OperandMkr <> &HFF Then
                     Mkr(nfrq, m).Operand = Mkr(nfrq, m).Operand - 1
                 End If
             Next
@@ -154,7 +154,7 @@ Public Class Mr_Smith_Marker
                 Mkr(nfrq, idx).Norm = False
                 Mkr(nfrq, idx).LenTxt = 0
                 Mkr(nfrq, idx).Txt = ""
-                Mkr(nfrq, idx).Tp = Smith.Impedance
+                Mkr(nfrq, idx).Tp = mkZ
                 Mkr(nfrq, idx).Check = False
             Next
             BUMkr(nfrq).frq = frequency(nfrq)
@@ -172,7 +172,7 @@ Public Class Mr_Smith_Marker
 
             BUMkr(nfrq).Txt = ""
 
-            BUMkr(nfrq).Tp = Smith.Impedance
+            BUMkr(nfrq).Tp = mkZ
 
             BUMkr(nfrq).Check = False
         Next
@@ -214,21 +214,21 @@ Public Class Mr_Smith_Marker
         Dim b As Double
         Dim swr As Double
         Select Case Tp
-            Case Smith.Impedance
+            Case mkZ
                 calc.ZtoGamma(Re, Im, Rnml, Ixnml)
                 Mkr(frq, LastMarker).Norm = False
-            Case Smith.Admitance
+            Case mkY
                 calc.YtoZ(Re, Im, ys, b)
                 calc.ZtoGamma(ys, b, Rnml, Ixnml)
                 Mkr(frq, LastMarker).Norm = False
-            Case Smith.XYPlane
+            Case mkS
                 calc.XY(Re, Im, Rnml, Ixnml)
                 Mkr(frq, LastMarker).Norm = False
-            Case Smith.GammaPlane
+            Case mkG
                 Rnml = Re
                 Ixnml = Im
                 Mkr(frq, LastMarker).Norm = False
-            Case Smith.SWR
+            Case mkW
                 ' Re is taken as SWR and converted with SWRtoGamma, then passed with Im to XY, the
                 ' same path as XYPlane input.
                 swr = calc.SWRtoGamma(Re)
@@ -263,21 +263,21 @@ Public Class Mr_Smith_Marker
         Dim b As Double
         Dim swr As Double
         Select Case Tp
-            Case Smith.Impedance
+            Case mkZ
                 calc.ZtoGamma(Re, Im, Rnml, Ixnml)
                 Mkr(frq, ActiveMarker).Norm = False
-            Case Smith.Admitance
+            Case mkY
                 calc.YtoZ(Re, Im, ys, b)
                 calc.ZtoGamma(ys, b, Rnml, Ixnml)
                 Mkr(frq, ActiveMarker).Norm = False
-            Case Smith.XYPlane
+            Case mkS
                 calc.XY(Re, Im, Rnml, Ixnml)
                 Mkr(frq, ActiveMarker).Norm = False
-            Case Smith.GammaPlane
+            Case mkG
                 Rnml = Re
                 Ixnml = Im
                 Mkr(frq, ActiveMarker).Norm = False
-            Case Smith.SWR
+            Case mkW
                 swr = calc.SWRtoGamma(Re)
                 calc.XY(swr, Im, Rnml, Ixnml)
                 Mkr(frq, ActiveMarker).Norm = False
@@ -311,17 +311,17 @@ Public Class Mr_Smith_Marker
         End If
         ' An unknown Tp leaves the caller's Re and Im unchanged.
         Select Case Tp
-            Case Smith.Impedance
+            Case mkZ
                 calc.GammatoZ(Rnml, Ixnml, Re, Im)
-            Case Smith.Admitance
+            Case mkY
                 calc.GammatoZ(Rnml, Ixnml, tmp0, tmp1)
                 calc.YtoZ(tmp0, tmp1, Re, Im)
-            Case Smith.XYPlane
+            Case mkS
                 calc.Rtheta(Rnml, Ixnml, Re, Im)
-            Case Smith.GammaPlane
+            Case mkG
                 Re = Rnml
                 Im = Ixnml
-            Case Smith.SWR
+            Case mkW
                 calc.Rtheta(Rnml, Ixnml, Re, Im)
                 ' Re is replaced by the SWR of the stored value, while Im keeps the second output
                 ' of Rtheta.

@@ -152,13 +152,13 @@ Friend Class Mr_Smith_common
     ''' Afterwards LastCsrTable = -1 marks that no cursor table is in use.
     ''' </summary>
     Friend Sub InitCsrTables()
-        For Is32bit = 0 To 31
-            CsrStatus(Is32bit).CsrConj = False
-            CsrStatus(Is32bit).CsrConstB = False
-            CsrStatus(Is32bit).CsrConstG = False
-            CsrStatus(Is32bit).CsrConstR = False
-            CsrStatus(Is32bit).CsrConstX = False
-            CsrStatus(Is32bit).CsrSWR = False
+        For i = 0 To MaxMarker - 1
+            CsrStatus(i).CsrConj = False
+            CsrStatus(i).CsrConstB = False
+            CsrStatus(i).CsrConstG = False
+            CsrStatus(i).CsrConstR = False
+            CsrStatus(i).CsrConstX = False
+            CsrStatus(i).CsrSWR = False
         Next
         For j = 0 To MaxCursor - 1
             CsrRec(j).Operation = 0

@@ -261,8 +261,8 @@ Public Class Print_Graph
         Dim mb As New SolidBrush(Color.Black)
         Dim myFont As New Font("System", 9)
         Dim markerLoader = New Mr_Smith_Marker
-        Dim num As String
-        num = ""
+        Dim MkrLabel As String
+        MkrLabel = ""
         Dim Mx As Single
         Dim My As Single
         Dim M As Marker
@@ -276,15 +276,15 @@ Public Class Print_Graph
             Case 0
                 ' Str leaves a leading space for non-negative numbers, so 5 prints as " 5". A
                 ' TxtMode other than 0 or 1 draws an empty string.
-                num = Str(no)
+                MkrLabel = Str(no)
             Case 1
                 ' Only the first LenTxt characters of the marker text are appended.
-                num = Str(no) + Left(M.Txt, M.LenTxt)
+                MkrLabel = Str(no) + Left(M.Txt, M.LenTxt)
             Case Else
 
         End Select
 
-        e.Graphics.DrawString(num, myFont, mb, Mx, My + 4)
+        e.Graphics.DrawString(MkrLabel, myFont, mb, Mx, My + 4)
         myFont.Dispose()
         mb.Dispose()
     End Sub

@@ -14,7 +14,7 @@ Public Class SetSWR
         SetMsg()
 
         Select Case OptMenu.Mode            'タイトルバーの表示
-            Case CONST_CURRENT
+            Case CsrSWR
                 Me.Text = Msg.SWRtitleCsrSWR
                 SWRValueTitle.Text = Msg.SWRValueTitleCsrSWR
 
@@ -24,7 +24,7 @@ Public Class SetSWR
                 ' InitScrollSWR then sets the scroll to -10, which keeps the text at 1.
                 SWRValue.Text = CStr(1.0)
                 InitScrollSWR()
-            Case CONST_VOLTAGE
+            Case CsrQ
                 Me.Text = Msg.SWRtitleCsrQ
                 SWRValueTitle.Text = Msg.SWRValueTitleCsrQ
 
@@ -53,7 +53,7 @@ Public Class SetSWR
         temp = util1.KMG(SWRValue.Text, NonZero)
 
         Select Case OptMenu.Mode
-            Case CONST_CURRENT
+            Case CsrSWR
                 ' With the negative scale on, both signs are allowed, but magnitudes below 1 are
                 ' pushed to 1 or -1. Zero goes to -1.
                 If DrawNegScl Then
@@ -75,7 +75,7 @@ Public Class SetSWR
                         temp = 1.0                 ' Positive scale
                     End If
                 End If
-            Case CONST_VOLTAGE
+            Case CsrQ
                 ' A Q below 0.1, the smallest the scroll bar holds, is raised to 0.1.
                 If temp < 0.1 Then
                     Beep()
@@ -109,7 +109,7 @@ Public Class SetSWR
         Value = util1.KMG(SWRValue.Text, NonZero)
 
         Select Case OptMenu.Mode
-            Case CONST_CURRENT
+            Case CsrSWR
                 If DrawNegScl Then
                     '    1.0<=x<=1000    positive scale              Big circle
                     '   -1000<=x<=-1.0   negative scale              small circle
@@ -129,7 +129,7 @@ Public Class SetSWR
                         Value = 1.0                                       ' Positive scale
                     End If
                 End If
-            Case CONST_VOLTAGE
+            Case CsrQ
                 ' Bug No14  2バイトスケール対応=I#  I%
                 If Value < 0.1 Then
                     Beep()
@@ -155,10 +155,10 @@ Public Class SetSWR
             Mr_Smith.RedrawMainWindow()
 
             Select Case OptMenu.Mode
-                Case CONST_CURRENT
+                Case CsrSWR
                     Enable.Chart.SWRcursor.Draw = True
                     Enable.Chart.SWRcursor.Ers = True
-                Case CONST_VOLTAGE
+                Case CsrQ
                     Enable.Chart.Qcursor.Draw = True
                     Enable.Chart.Qcursor.Ers = True
             End Select
@@ -167,11 +167,11 @@ Public Class SetSWR
             ' erase on, and the dialog closes.
             If lastCSR = MaxCursor Then
                 Select Case OptMenu.Mode
-                    Case CONST_CURRENT
+                    Case CsrSWR
                         Enable.Chart.SWRcursor.Draw = False
                         Enable.Chart.Qcursor.Draw = False
                         Enable.Chart.SWRcursor.Ers = True
-                    Case CONST_VOLTAGE
+                    Case CsrQ
                         Enable.Chart.SWRcursor.Draw = False
                         Enable.Chart.Qcursor.Draw = False
                         Enable.Chart.Qcursor.Ers = True
@@ -190,19 +190,19 @@ Public Class SetSWR
     ''' body runs once even when LastCursor is below zero, so record 0 is always checked.
     ''' </summary>
     Private Function ChkDrawnCursor(ByVal Value#) As Boolean
-        Dim flag As Boolean
+        Dim Found As Boolean
         Dim i%
         Dim LastCSR% = LastCursor
         Dim mode% = CInt(OptMenu.Mode)
         i = 0
-        flag = False
+        Found = False
         Do
             If (CsrRec(i).Operation = mode AndAlso CsrRec(i).Operand.Re = Value) Then
-                flag = True
+                Found = True
             End If
             i += 1
-        Loop While ((Not flag) And (i <= LastCSR))
-        Return flag
+        Loop While ((Not Found) And (i <= LastCSR))
+        Return Found
     End Function
 
     Private Sub ExitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitButton.Click
@@ -226,7 +226,7 @@ Public Class SetSWR
     ''' </summary>
     Private Sub InitScrollSWR()
         Select Case OptMenu.Mode            'スクロールバーの初期設定
-            Case CONST_CURRENT
+            Case CsrSWR
                 If DrawNegScl Then
                     VScroll1.Maximum = CInt(1000)
                     VScroll1.Minimum = CInt(-1000)
@@ -234,7 +234,7 @@ Public Class SetSWR
                     VScroll1.Maximum = CInt(-1)                  ' Positive scale
                     VScroll1.Minimum = CInt(-1000)
                 End If
-            Case CONST_VOLTAGE
+            Case CsrQ
                 VScroll1.Maximum = CInt(-1)
                 VScroll1.Minimum = CInt(-1000)
         End Select

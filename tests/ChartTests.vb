@@ -90,7 +90,7 @@ Public Class ChartTests
                                 End Sub)
         App.Click(App.Main.M_option, App.Main.DrawSWRCircle)
         App.AllAnswered()
-        Assert.Equal(CONST_CURRENT, CsrRec(LastCursor).Operation)
+        Assert.Equal(CsrSWR, CsrRec(LastCursor).Operation)
         Assert.Equal(2.0, CsrRec(LastCursor).Operand.Re)
         Assert.True(Drawn(Chart(), 0, -1.0 / 3))
 
@@ -103,7 +103,7 @@ Public Class ChartTests
                                 End Sub)
         App.Click(App.Main.M_option, App.Main.DrawQcursor)
         App.AllAnswered()
-        Assert.Equal(CONST_VOLTAGE, CsrRec(LastCursor).Operation)
+        Assert.Equal(CsrQ, CsrRec(LastCursor).Operation)
 
         App.OnDialog(Of EraseSWR)(Sub(d)
                                       d.SWRCircleList.SelectedIndex = 0
@@ -113,7 +113,7 @@ Public Class ChartTests
         App.Click(App.Main.M_option, App.Main.EraseSWRCircle)
         App.AllAnswered()
         Assert.False(Drawn(Chart(), 0, -1.0 / 3))
-        Assert.Equal(CONST_VOLTAGE, CsrRec(0).Operation)
+        Assert.Equal(CsrQ, CsrRec(0).Operation)
     End Sub
 
     ''' <summary>

@@ -131,7 +131,7 @@ Public Class FileTests
                                     End Sub)
         App.Click(App.Main.M_option, App.Main.MagPhaseToolStripMenuItem)
         App.AllAnswered()
-        Assert.Equal(Operation.LdCsr, CsrRec(LastCursor).Operation)
+        Assert.Equal(CsrIpt, CsrRec(LastCursor).Operation)
         Assert.Equal("half", CsrRec(LastCursor).OperandTxt)
         Assert.Equal(0.5, CsrTable(LastCsrTable, 1).Im, 6)
         Assert.Equal(9999.0, CsrTable(LastCsrTable, 3).Re)
@@ -143,6 +143,6 @@ Public Class FileTests
         App.OnMessage()
         App.Click(App.Main.M_option, App.Main.EraseImportCsr)
         App.AllAnswered()
-        Assert.NotEqual(CInt(Operation.LdCsr), CsrRec(0).Operation)
+        Assert.NotEqual(CsrIpt, CsrRec(0).Operation)
     End Sub
 End Class
