@@ -18,13 +18,13 @@ Class Draw_Chart
         '
         Select Case Sys.ChartType
             '---- Z系スミスチャート ----
-            Case 0
+            Case chZ
                 DrawChartZ()
             '---- Y系スミスチャート ----
-            Case 1
+            Case chY
                 DrawChartY()
             '---- Z,Y系スミスチャート ----
-            Case 2
+            Case chI
                 DrawChartI()
         End Select
 
@@ -39,7 +39,7 @@ Class Draw_Chart
 
         ' Drawing a grid directly also records the mode, so a later DrawChart or RedrawSmithChart
         ' repeats it.
-        Sys.ChartType = 2
+        Sys.ChartType = chI
 
     End Sub
     '-----------------------------------------------------------------------
@@ -50,7 +50,7 @@ Class Draw_Chart
         C.Ysmith(Mr_Smith.SmithChart, 22, 24)
 
 
-        Sys.ChartType = 1
+        Sys.ChartType = chY
 
     End Sub
     '-----------------------------------------------------------------------
@@ -61,7 +61,7 @@ Class Draw_Chart
         C.Ysmith(Mr_Smith.SmithChart, 15, 15)
         C.Zsmith(Mr_Smith.SmithChart, 21, 23)
 
-        Sys.ChartType = 0
+        Sys.ChartType = chZ
 
     End Sub
     '-----------------------------------------------------------------------

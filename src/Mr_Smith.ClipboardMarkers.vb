@@ -25,7 +25,7 @@ Partial Friend Class Mr_Smith
         If i <= LastMarker Then
             wkText = wkText & "frequency" & ","
             Select Case Mkr(0, i).Tp
-                Case 0
+                Case mkZ
                     wkText = wkText & "R" & i.ToString & ",X" & i.ToString
                     wkText = wkText & vbCrLf
                     For j = 0 To Sys.Point - 1
@@ -51,7 +51,7 @@ Partial Friend Class Mr_Smith
                         wkText = wkText & vbCrLf
 
                     Next
-                Case 1
+                Case mkY
                     wkText = wkText & "G" & i.ToString & ",B" & i.ToString
                     wkText = wkText & vbCrLf
                     For j = 0 To Sys.Point - 1
@@ -81,7 +81,7 @@ Partial Friend Class Mr_Smith
                         wkText = wkText & vbCrLf
 
                     Next
-                Case 2
+                Case mkS
                     wkText = wkText & "Mag" & i.ToString & ",Phase" & i.ToString
                     wkText = wkText & vbCrLf
                     For j = 0 To Sys.Point - 1
@@ -97,7 +97,7 @@ Partial Friend Class Mr_Smith
                         wkText = wkText & vbCrLf
 
                     Next
-                Case 3
+                Case mkG
                     wkText = wkText & "Re" & i.ToString & ",Im" & i.ToString
                     wkText = wkText & vbCrLf
                     For j = 0 To Sys.Point - 1
@@ -113,7 +113,7 @@ Partial Friend Class Mr_Smith
                         wkText = wkText & vbCrLf
 
                     Next
-                Case 4
+                Case mkW
                     wkText = wkText & "SWR" & i.ToString & ",Phase" & i.ToString
                     wkText = wkText & vbCrLf
                     For j = 0 To Sys.Point - 1
@@ -164,15 +164,15 @@ Partial Friend Class Mr_Smith
         ' rule, which keeps each value under its label.
         For j = 0 To LastMkr
             Select Case Mkr(0, j).Tp
-                Case 0
+                Case mkZ
                     WkText = WkText & "R" & j.ToString & vbTab & "X" & j.ToString
-                Case 1
+                Case mkY
                     WkText = WkText & "G" & j.ToString & vbTab & "B" & j.ToString
-                Case 2
+                Case mkS
                     WkText = WkText & "Mag" & j.ToString & vbTab & "Phase" & j.ToString
-                Case 3
+                Case mkG
                     WkText = WkText & "Re" & j.ToString & vbTab & "Im" & j.ToString
-                Case 4
+                Case mkW
                     WkText = WkText & "SWR" & j.ToString & vbTab & "Phase" & j.ToString
             End Select
             ' The last marker ends the line. Every other marker is followed by a tab, so no
@@ -201,7 +201,7 @@ Partial Friend Class Mr_Smith
 
             For j = 0 To LastMkr
                 Select Case Mkr(0, j).Tp
-                    Case 0
+                    Case mkZ
                         cmn.GammatoZ(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
                         If Mkr(0, j).Norm Then
                             WkZ.Re = Re
@@ -212,7 +212,7 @@ Partial Friend Class Mr_Smith
                         End If
 
                         WkText = WkText & Re.ToString & vbTab & Im.ToString
-                    Case 1
+                    Case mkY
                         cmn.GammatoZ(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
                         cmn.YtoZ(Re, Im, WkRe, WkIm)
                         If Mkr(0, j).Norm Then
@@ -223,14 +223,14 @@ Partial Friend Class Mr_Smith
                             WkIm = wkZ2.Im
                         End If
                         WkText = WkText & WkRe.ToString & vbTab & WkIm.ToString
-                    Case 2
+                    Case mkS
                         cmn.Rtheta(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
                         WkText = WkText & Re.ToString & vbTab & Im.ToString
-                    Case 3
+                    Case mkG
                         Re = Mkr(i, j).Re
                         Im = Mkr(i, j).Im
                         WkText = WkText & Re.ToString & vbTab & Im.ToString
-                    Case 4
+                    Case mkW
                         ' wkZ2 is reused here to hold the reflection coefficient for GammatoSWR.
                         wkZ2.Re = Mkr(i, j).Re
                         wkZ2.Im = Mkr(i, j).Im
@@ -266,16 +266,16 @@ Partial Friend Class Mr_Smith
 
         For j = 0 To LastMkr
             Select Case Mkr(0, j).Tp
-                Case 0
+                Case mkZ
                     WkText = WkText & "R" & j.ToString & "," & "X" & j.ToString
 
-                Case 1
+                Case mkY
                     WkText = WkText & "G" & j.ToString & "," & "B" & j.ToString
-                Case 2
+                Case mkS
                     WkText = WkText & "Mag" & j.ToString & "," & "Phase" & j.ToString
-                Case 3
+                Case mkG
                     WkText = WkText & "Re" & j.ToString & "," & "Im" & j.ToString
-                Case 4
+                Case mkW
                     WkText = WkText & "SWR" & j.ToString & "," & "Phase" & j.ToString
             End Select
             If j = LastMkr Then
@@ -300,7 +300,7 @@ Partial Friend Class Mr_Smith
 
             For j = 0 To LastMkr
                 Select Case Mkr(0, j).Tp
-                    Case 0
+                    Case mkZ
                         cmn.GammatoZ(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
                         If Mkr(0, j).Norm Then
                             WkZ.Re = Re
@@ -312,7 +312,7 @@ Partial Friend Class Mr_Smith
 
                         WkText = WkText & Re.ToString & "," & Im.ToString
 
-                    Case 1
+                    Case mkY
                         cmn.GammatoZ(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
                         cmn.YtoZ(Re, Im, WkRe, WkIm)
                         If Mkr(0, j).Norm Then
@@ -323,14 +323,14 @@ Partial Friend Class Mr_Smith
                             WkIm = wkZ2.Im
                         End If
                         WkText = WkText & WkRe.ToString & "," & WkIm.ToString
-                    Case 2
+                    Case mkS
                         cmn.Rtheta(Mkr(i, j).Re, Mkr(i, j).Im, Re, Im)
                         WkText = WkText & Re.ToString & "," & Im.ToString
-                    Case 3
+                    Case mkG
                         Re = Mkr(i, j).Re
                         Im = Mkr(i, j).Im
                         WkText = WkText & Re.ToString & "," & Im.ToString
-                    Case 4
+                    Case mkW
                         wkZ2.Re = Mkr(i, j).Re
                         wkZ2.Im = Mkr(i, j).Im
                         SWR = cmn.GammatoSWR(wkZ2)
@@ -406,18 +406,18 @@ Partial Friend Class Mr_Smith
             End If
 
             Select Case Mkr(0, i).Operation
-                Case 0
+                Case opNew
                     wkSTR = wkSTR & "New marker"
-                Case 255
+                Case opNop
                     wkSTR = wkSTR & "Non operation"
 
-                Case 100
+                Case opMouse
                     wkSTR = wkSTR & "New marker(by Mouse)"
-                Case 101
+                Case opRX
                     wkSTR = wkSTR & "New marker(inported by R+jX)"
-                Case 102
+                Case opGB
                     wkSTR = wkSTR & "New marker(inported by G+jB)"
-                Case 103
+                Case opMagPhase
                     wkSTR = wkSTR & "New marker(inported by Mag∠phase)"
                 ' Any other operation code falls back to the marker's own Txt.
                 Case Else
@@ -562,7 +562,7 @@ Partial Friend Class Mr_Smith
                     Mkr(k, LastMarker).OpeParam.Im = 0
                     Mkr(k, LastMarker).OpeParam.Re = 0
                     Mkr(k, LastMarker).Operand = 0
-                    Mkr(k, LastMarker).Operation = 0
+                    Mkr(k, LastMarker).Operation = opNew
                     Mkr(k, LastMarker).Re = ReFlectionCoeff
                     ' Every row is stored as a reflection coefficient. Tp keeps the pasted format
                     ' so later exports write it back in the same form.
@@ -729,7 +729,7 @@ Partial Friend Class Mr_Smith
                     Mkr(k, LastMarker).OpeParam.Im = 0
                     Mkr(k, LastMarker).OpeParam.Re = 0
                     Mkr(k, LastMarker).Operand = 0
-                    Mkr(k, LastMarker).Operation = 0
+                    Mkr(k, LastMarker).Operation = opNew
                     Mkr(k, LastMarker).Re = ReFlectionCoeff
                     Mkr(k, LastMarker).Tp = ImpType
                     Mkr(k, LastMarker).Txt = "Imp"

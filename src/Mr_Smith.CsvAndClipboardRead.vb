@@ -331,7 +331,7 @@ Private Function LoadMkrCsv(ByVal tp As Integer) As Boolean
                 Mkr(i, 0).OpeParam.Im = 0
                 Mkr(i, 0).OpeParam.Re = 0
                 Mkr(i, 0).Operand = 0
-                Mkr(i, 0).Operation = 0
+                Mkr(i, 0).Operation = opNew
                 ' Mkr keeps the converted chart coordinates, not the values read from the file.
                 Mkr(i, 0).Re = Xpp
                 Mkr(i, 0).Tp = tp

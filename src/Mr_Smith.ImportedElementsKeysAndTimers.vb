@@ -498,7 +498,7 @@ L1:
                         Mkr(l, 0).OpeParam.Im = 0.0
                         Mkr(l, 0).OpeParam.Re = 0.0
                         Mkr(l, 0).Operand = 0
-                        Mkr(l, 0).Operation = 0
+                        Mkr(l, 0).Operation = opNew
                         Mkr(l, 0).Re = tmpR
                         Mkr(l, 0).Tp = Tp
                         Mkr(l, 0).Txt = ""

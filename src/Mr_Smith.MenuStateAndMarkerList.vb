@@ -248,23 +248,23 @@ Partial Friend Class Mr_Smith
         ' Type 0 shows Ω, type 1 shows S and type 3 shows U. Types 2 and 4 show a magnitude and an
         ' angle in degrees, with the angle cut to the first 8 characters of Str.
         Select Case Tp
-            Case 0
+            Case mkZ
                 Call msc.dispZ(Mkr, MkrSts, MkrMag, MkrUnit)
                 Unit = "Ω"
-            Case 1
+            Case mkY
                 Call msc.dispZ(Mkr, MkrSts, MkrMag, MkrUnit)
                 Unit = "S"
-            Case 2
+            Case mkS
                 MkrMag = UTL.GMK(Re)
                 MkrUnit = Strings.Left(Str(Im), 8)
                 MkrSts = "U ∠"
                 Unit = "deg"
-            Case 4
+            Case mkW
                 MkrMag = UTL.GMK(Re)
                 MkrUnit = Strings.Left(Str(Im), 8)
                 MkrSts = "U ∠"
                 Unit = "deg"
-            Case 3
+            Case mkG
                 Call msc.dispZ(Mkr, MkrSts, MkrMag, MkrUnit)
                 Unit = "U"
         End Select
@@ -297,11 +297,11 @@ Partial Friend Class Mr_Smith
                 ActiveMarker = i
                 j = Mkr(TpNum, i).Tp
                 Select Case Mkr(TpNum, i).Tp
-                    Case 2, 4
+                    Case mkS, mkW
 
-                    Case 0, 1
+                    Case mkZ, mkY
 
-                    Case 3
+                    Case mkG
 
                 End Select
             Next
@@ -325,8 +325,8 @@ Partial Friend Class Mr_Smith
         MkrMag = UTL.GMK(re)
         MkrUnit = Strings.Left(Str(im), 8)
         MkrSts = "U ∠"
-        ' Forces the active marker at the active frequency to type 2.
-        Mr_Smith_common.Mkr(Active_frq, ActiveMarker).Tp = 2
+        ' Forces the active marker at the active frequency to type mkS.
+        Mr_Smith_common.Mkr(Active_frq, ActiveMarker).Tp = mkS
     End Sub
 
     Private Sub PrintMarker(ByVal Re As Double, ByVal Im As Double, ByVal Tp As Integer)
@@ -339,23 +339,23 @@ Partial Friend Class Mr_Smith
         Mkr.Re = Re
         Mkr.Im = Im
         Select Case Tp
-            Case 0
+            Case mkZ
                 Call msc.dispZ(Mkr, MkrUnit, MkrSts, MkrMag)
                 Dim MkrVal0Mag As String = MkrSts
                 Dim MkrVal0Re As String = MkrMag
-            Case 1
+            Case mkY
                 Call msc.dispZ(Mkr, MkrUnit, MkrSts, MkrMag)
                 Dim MkrVal1Mag As String = MkrSts
                 Dim MkrVal1Re As String = MkrMag
-            Case 2
+            Case mkS
                 Dim MkrVal2Mag As String = UTL.GMK(Re)
                 Dim MkrVal2Re As String = Strings.Left(Str(Im), 8)
                 MkrUnit = "u ∠"
-            Case 4
+            Case mkW
                 Dim MkrVal4Mag As String = UTL.GMK(Re)
                 Dim MkrVal4Re As String = Strings.Left(Str(Im), 8)
                 MkrUnit = "u ∠"
-            Case 3
+            Case mkG
                 Call msc.dispZ(Mkr, MkrUnit, MkrSts, MkrMag)
                 Dim MkrVal3Mag As String = MkrSts
                 Dim MkrVal3Re As String = MkrMag
@@ -394,11 +394,11 @@ Partial Friend Class Mr_Smith
         Call msc.GammatoZ(Re, im, R, X)
         ' For a chart type other than 0, 1 or 2, Zext stays zero and no unit is shown.
         Select Case Sys.ChartType
-            Case 0, 2
+            Case chZ, chI
                 Zext.Re = R
                 Zext.Im = X
                 unit = "Ω"
-            Case 1
+            Case chY
                 Call msc.YtoZ(R, X, Xr, Xi)
                 Zext.Re = Xr
                 Zext.Im = Xi
@@ -599,23 +599,23 @@ Partial Friend Class Mr_Smith
         If mkrdat.Check Then
             MarkerType.Enabled = True
             Select Case mkrdat.Tp
-                Case 0
+                Case mkZ
                     SelectZmarker.Checked = True
                     SelectNormarize.Enabled = True
                     If mkrdat.Norm = True Then SelectNormarize.Checked = True
-                Case 1
+                Case mkY
                     SelectYmarker.Checked = True
                     SelectNormarize.Enabled = True
                     If mkrdat.Norm = True Then SelectNormarize.Checked = True
                 ' Types 2 and 3 both select the G marker. Only the Re/Im check tells them apart,
                 ' with 3 checked.
-                Case 2
+                Case mkS
                     SelectGmarker.Checked = True
                     SelectReIm.Enabled = True
                     SelectReIm.Checked = False
-                Case 4
+                Case mkW
                     SelectSmarker.Checked = True
-                Case 3
+                Case mkG
                     SelectGmarker.Checked = True
                     SelectReIm.Enabled = True
                     SelectReIm.Checked = True

@@ -367,7 +367,7 @@ PrnErr:
                     Input(1, cmn.CsrRec(i).Operand.Re)
                     Input(1, cmn.CsrRec(i).Operation)
                     Input(1, cmn.CsrRec(i).OperandTxt)
-                    If cmn.CsrRec(i).Operation = 21 Then TableCheck = True
+                    If cmn.CsrRec(i).Operation = CsrIpt Then TableCheck = True
                 Next i
 
                 For i = 0 To cmn.LastMarker

@@ -513,7 +513,7 @@ SaveMkrTxtError1:
             ' The marker's type in row 0 chooses the column pair for the whole trace. Unknown
             ' types give only the "frequency" heading.
             Select Case Mkr(0, i).Tp
-                Case 0
+                Case mkZ
                     ' Column names carry the marker number, e.g. "R3" and "X3".
                     MkrData = MkrData & "R" & i.ToString & vbTab & "X" & i.ToString
                     MkrData = MkrData & vbCrLf
@@ -534,7 +534,7 @@ SaveMkrTxtError1:
                         MkrData = MkrData + ImpRre.ToString + vbTab + ImpRim.ToString
                         MkrData = MkrData & vbCrLf
                     Next j
-                Case 1
+                Case mkY
                     MkrData = MkrData & "G" & i.ToString & vbTab & "B" & i.ToString
                     MkrData = MkrData & vbCrLf
                     For j = 0 To LastMkr
@@ -554,7 +554,7 @@ SaveMkrTxtError1:
                         MkrData = MkrData + AdmRre.ToString + vbTab + AdmRiM.ToString
                         MkrData = MkrData & vbCrLf
                     Next j
-                Case 2
+                Case mkS
                     MkrData = MkrData & "Mag" & i.ToString & vbTab & "Phase" & i.ToString
                     MkrData = MkrData & vbCrLf
                     For j = 0 To LastMkr
@@ -564,7 +564,7 @@ SaveMkrTxtError1:
                         MkrData = MkrData + TheR.ToString + vbTab + TheI.ToString
                         MkrData = MkrData & vbCrLf
                     Next j
-                Case 3
+                Case mkG
                     MkrData = MkrData & "Re" & i.ToString & vbTab & "Im" & i.ToString
                     MkrData = MkrData & vbCrLf
                     For j = 0 To LastMkr
@@ -575,7 +575,7 @@ SaveMkrTxtError1:
                         MkrData = MkrData + ImpRre.ToString + vbTab + ImpRim.ToString
                         MkrData = MkrData & vbCrLf
                     Next j
-                Case 4
+                Case mkW
                     MkrData = MkrData & "SWR" & i.ToString & vbTab & "Phase" & i.ToString
                     MkrData = MkrData & vbCrLf
                     For j = 0 To LastMkr

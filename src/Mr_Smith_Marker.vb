@@ -63,7 +63,7 @@ Public Class Mr_Smith_Marker
                 Dim OperandMkr = Mkr(nfrq, m).Operand
                 If OperandMkr = ActiveMarker Then
                     Mkr(nfrq, m).Operand = &HFF
-                    Mkr(nfrq, m).Operation = 0
+                    Mkr(nfrq, m).Operation = opNew
                     Mkr(nfrq, m).Txt = Txt
                     Mkr(nfrq, m).LenTxt = Len(Mkr(nfrq, m).Txt)
                 ElseIf OperandMkr > ActiveMarker AndAlso OperandMkr <> &HFF Then
@@ -150,7 +150,7 @@ Public Class Mr_Smith_Marker
 
                 Mkr(nfrq, idx).Im = 0
                 Mkr(nfrq, idx).Operand = 0
-                Mkr(nfrq, idx).Operation = &HFF
+                Mkr(nfrq, idx).Operation = opNop
                 Mkr(nfrq, idx).Norm = False
                 Mkr(nfrq, idx).LenTxt = 0
                 Mkr(nfrq, idx).Txt = ""
@@ -164,7 +164,7 @@ Public Class Mr_Smith_Marker
 
             BUMkr(nfrq).Operand = 0
 
-            BUMkr(nfrq).Operation = &HFF
+            BUMkr(nfrq).Operation = opNop
 
             BUMkr(nfrq).Norm = False
 

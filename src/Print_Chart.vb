@@ -8,9 +8,9 @@ Public Class Print_Chart
         ' Chart types 0, 1 and 2 give impedance, admittance or both. Any other value prints no
         ' grid.
         Select Case Sys.ChartType
-            Case 0 : DrawChartZ(e)
-            Case 1 : DrawChartY(e)
-            Case 2 : DrawChartI(e)
+            Case chZ : DrawChartZ(e)
+            Case chY : DrawChartY(e)
+            Case chI : DrawChartI(e)
         End Select
     End Sub
 
