@@ -169,15 +169,15 @@ Class Draw_Chart
 
         For i = 0 To LastCursor
             Select Case CsrRec(i).Operation
-                Case 5
+                Case CsrSWR
                     CircleSWR(CsrRec(i).Operand.Re, 41, True)
                     '----ＳＷＲのｶｰｿﾙ消す -----
                     Enable.Chart.SWRcursor.Ers = True
-                Case 6
+                Case CsrQ
                     CircleQ(CsrRec(i).Operand.Re, 42)
                     '---- Ｑのカーソルを消す -----
                     Enable.Chart.Qcursor.Ers = True
-                Case 21
+                Case CsrIpt
                     ' Operand.Re holds the CsrTable row; CInt rounds it to the nearest integer.
                     CircleReIm(Mr_Smith.SmithChart, i, CInt(CsrRec(i).Operand.Re), 43)
                     Enable.Chart.ImpCursorErase = True
@@ -392,37 +392,37 @@ Class Draw_Chart
                 ' nothing.
                 mke = Mk.LoadMarker(fn, i, 255, Ze_Re, Ze_Im)
                 Select Case mke.Operation
-                    Case 0
+                    Case opNew
                         PrintNewMarker(i)
-                    Case 3
+                    Case opSerialC
                         TraceZmarker(fn, i)
-                    Case 2
+                    Case opSerialL
                         TraceZmarker(fn, i)
-                    Case 1
+                    Case opSerialR
                         TraceZmarker(fn, i)
-                    Case 4
+                    Case opSerialX
                         TraceZmarker(fn, i)
-                    Case 5
+                    Case opSerialY
                         TraceZmarker(fn, i)
-                    Case 6
+                    Case opSerialIM
                         TraceZmarker(fn, i)
-                    Case 13
+                    Case opPararelC
                         TraceYmarker(fn, i)
-                    Case 12
+                    Case opPararelL
                         TraceYmarker(fn, i)
-                    Case 11
+                    Case opPararelR
                         TraceYmarker(fn, i)
-                    Case 14
+                    Case opPararelX
                         TraceYmarker(fn, i)
-                    Case 15
+                    Case opPararelZ
                         TraceYmarker(fn, i)
-                    Case 16
+                    Case opPararelIM
                         TraceYmarker(fn, i)
-                    Case 23
+                    Case opConnTL_d
                         TraceLDmarker(fn, i)
-                    Case 22
+                    Case opConnTL_l
                         TraceLWmarker(fn, i)
-                    Case 21
+                    Case opConnTL_m
                         TraceLMmarker(fn, i)
                 End Select
             Next

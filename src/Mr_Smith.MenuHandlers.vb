@@ -49,7 +49,7 @@ Partial Friend Class Mr_Smith
             SetDialogPosition()
             ' Mode is the only thing that differs from the Q handlers, so 5 is what makes the
             ' shared SetSWR dialog work on SWR circles.
-            OptMenu.Mode = 5
+            OptMenu.Mode = CsrSWR
             SetSwrFrm.ShowDialog()
         Else
             Beep()
@@ -65,7 +65,7 @@ Partial Friend Class Mr_Smith
 
         LastCsr = LastCursor
         SetDialogPosition()
-        OptMenu.Mode = 5
+        OptMenu.Mode = CsrSWR
         ' The same EraseSWR dialog serves SWR, Q and imported-scale cursors. Mode 5 picks SWR
         ' here.
         EraseSwrFrm.ShowDialog()
@@ -86,7 +86,7 @@ Partial Friend Class Mr_Smith
         If LastCursor < SwrMaxStp Then
             SetDialogPosition()
             ' Mode 6 picks Q circles in the shared dialog; the count limit is the same 128.
-            OptMenu.Mode = 6
+            OptMenu.Mode = CsrQ
             SetSwrFrm.ShowDialog()
         Else
             Beep()
@@ -100,7 +100,7 @@ Partial Friend Class Mr_Smith
         Dim LastCsr As Integer
         LastCsr = LastCursor
         SetDialogPosition()
-        OptMenu.Mode = 6
+        OptMenu.Mode = CsrQ
         EraseSwrFrm.ShowDialog()
         Dim Dword As Double
 
@@ -116,7 +116,7 @@ Partial Friend Class Mr_Smith
         LastCsr = LastCursor
         SetDialogPosition()
         ' Mode 21 is the imported-scale cursor code, the same one EraseImportCsr sets.
-        OptMenu.Mode = 21
+        OptMenu.Mode = CsrIpt
         EraseSwrFrm.ShowDialog()
         Dim Dword As Double
 
@@ -430,7 +430,7 @@ L0:
         ' after it closes.
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 4
+            ParamRotate.Mode = opSerialX
             Msg = Mr_Smith_common.Msg.RotateSX
             SetParamRotate(Msg)
             RotObj.ShowDialog()
@@ -446,7 +446,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 3
+            ParamRotate.Mode = opSerialC
             Msg = Mr_Smith_common.Msg.RotateSC
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -463,7 +463,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 2
+            ParamRotate.Mode = opSerialL
             Msg = Mr_Smith_common.Msg.RotateSL
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -480,7 +480,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 1
+            ParamRotate.Mode = opSerialR
             Msg = Mr_Smith_common.Msg.RotateSR
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -497,7 +497,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 14
+            ParamRotate.Mode = opPararelX
             Msg = Mr_Smith_common.Msg.RotatePX
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -514,7 +514,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 13
+            ParamRotate.Mode = opPararelC
             Msg = Mr_Smith_common.Msg.RotatePC
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -531,7 +531,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 12
+            ParamRotate.Mode = opPararelL
             Msg = Mr_Smith_common.Msg.RotatePL
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -548,7 +548,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 11
+            ParamRotate.Mode = opPararelR
             Msg = Mr_Smith_common.Msg.RotatePR
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -574,7 +574,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 21
+            ParamRotate.Mode = opConnTL_m
             Msg = Mr_Smith_common.Msg.RotateLine
             SetParamRotate(Msg)
             RotObj3.ShowDialog()
@@ -589,7 +589,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 22
+            ParamRotate.Mode = opConnTL_l
             Msg = Mr_Smith_common.Msg.RotateLine
             SetParamRotate(Msg)
             RotObj3.ShowDialog()
@@ -604,7 +604,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 23
+            ParamRotate.Mode = opConnTL_d
             Msg = Mr_Smith_common.Msg.RotateLine
             SetParamRotate(Msg)
             RotObj3.ShowDialog()
@@ -772,7 +772,7 @@ L0:
         ' Same 128-cursor limit and mode 5 as the SWR draw menu item; change both together.
         If LastCursor < SwrMaxStp Then
             SetDialogPosition()
-            OptMenu.Mode = 5
+            OptMenu.Mode = CsrSWR
             SetSwrFrm.ShowDialog()
         Else
             Beep()
@@ -788,7 +788,7 @@ L0:
 
         LastCsr = LastCursor
         SetDialogPosition()
-        OptMenu.Mode = 5
+        OptMenu.Mode = CsrSWR
         EraseSwrFrm.ShowDialog()
         Dim Dword As Double
 
@@ -807,7 +807,7 @@ L0:
         ' Same 128-cursor limit and mode 6 as the Q draw menu item; change both together.
         If LastCursor < SwrMaxStp Then
             SetDialogPosition()
-            OptMenu.Mode = 6
+            OptMenu.Mode = CsrQ
             SetSwrFrm.ShowDialog()
         Else
             Beep()
@@ -821,7 +821,7 @@ L0:
         Dim LastCsr As Integer
         LastCsr = LastCursor
         SetDialogPosition()
-        OptMenu.Mode = 6
+        OptMenu.Mode = CsrQ
         EraseSwrFrm.ShowDialog()
         Dim Dword As Double
 
@@ -836,7 +836,7 @@ L0:
 
         LastCsr = LastCursor
         SetDialogPosition()
-        OptMenu.Mode = 21
+        OptMenu.Mode = CsrIpt
         EraseSwrFrm.ShowDialog()
         Dim Dword As Double
 
@@ -946,7 +946,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 4
+            ParamRotate.Mode = opSerialX
             Msg = Mr_Smith_common.Msg.RotateSX
             SetParamRotate(Msg)
             RotObj.ShowDialog()
@@ -965,7 +965,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 3
+            ParamRotate.Mode = opSerialC
             Msg = Mr_Smith_common.Msg.RotateSC
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -985,7 +985,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 2
+            ParamRotate.Mode = opSerialL
             Msg = Mr_Smith_common.Msg.RotateSL
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -1005,7 +1005,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 1
+            ParamRotate.Mode = opSerialR
             Msg = Mr_Smith_common.Msg.RotateSR
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -1025,7 +1025,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 14
+            ParamRotate.Mode = opPararelX
             Msg = Mr_Smith_common.Msg.RotatePX
             ParamRotate.Title = Msg
             SetParamRotate(Msg)
@@ -1045,7 +1045,7 @@ L0:
 
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 13
+            ParamRotate.Mode = opPararelC
             Msg = Mr_Smith_common.Msg.RotatePC
             ParamRotate.Title = Msg
             SetParamRotate(Msg)

@@ -16,7 +16,7 @@ Partial Class Mr_Smith
         If Mk.CheckMarkIndex = True Then
             SetDialogPosition()
             ' Mode is set before SetParamRotate and the dialog run.
-            ParamRotate.Mode = 12
+            ParamRotate.Mode = opPararelL
             Dim TtlBuf = Msg.RotatePL
             ParamRotate.Title = TtlBuf
             SetParamRotate(TtlBuf)
@@ -36,7 +36,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 11
+            ParamRotate.Mode = opPararelR
             Dim TtlBuf = Msg.RotatePR
             ParamRotate.Title = TtlBuf
             SetParamRotate(TtlBuf)
@@ -54,7 +54,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 21
+            ParamRotate.Mode = opConnTL_m
             Dim TtlBuf = Msg.RotateLine
             ' The SetRotate handlers also store the title in ParamRotate.Title. Here it goes only
             ' to SetParamRotate.
@@ -70,7 +70,7 @@ Partial Class Mr_Smith
 
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 22
+            ParamRotate.Mode = opConnTL_l
             Dim TtlBuf = Msg.RotateLine
             SetParamRotate(TtlBuf)
             frmRot3.ShowDialog()
@@ -84,7 +84,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 23
+            ParamRotate.Mode = opConnTL_d
             Dim TtlBuf = Msg.RotateLine
             SetParamRotate(TtlBuf)
             frmRot3.ShowDialog()
@@ -311,7 +311,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 5
+            ParamRotate.Mode = opSerialY
             Dim TtlBuf = Msg.RotateY
             SetParamRotate(TtlBuf)
             frmRot2.ShowDialog()
@@ -328,7 +328,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 15
+            ParamRotate.Mode = opPararelZ
             Dim TtlBuf = Msg.RotateZ
             SetParamRotate(TtlBuf)
             frmRot2.ShowDialog()
@@ -341,7 +341,7 @@ Partial Class Mr_Smith
     ''' in parallel, using mode 16.
     ''' </summary>
     Private Sub ImportedElementToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles PFromClipBoardToolStripMenuItem1.Click
-        ParamRotate.Mode = 16
+        ParamRotate.Mode = opPararelIM
         Call ConnectPastedMarkerMain()
     End Sub
     Private Sub YToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles YToolStripMenuItem.Click
@@ -349,7 +349,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 5
+            ParamRotate.Mode = opSerialY
             Dim TtlBuf = Msg.RotateY
             SetParamRotate(TtlBuf)
             frmRot2.ShowDialog()
@@ -358,13 +358,13 @@ Partial Class Mr_Smith
     End Sub
 
     Private Sub FromFileToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
-        ParamRotate.Mode = 6
+        ParamRotate.Mode = opSerialIM
         Call ConnectImportedMarkerMain()
 
     End Sub
 
     Private Sub FromFileToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs)
-        ParamRotate.Mode = 16
+        ParamRotate.Mode = opPararelIM
         Call ConnectImportedMarkerMain()
 
     End Sub
@@ -374,7 +374,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 15
+            ParamRotate.Mode = opPararelZ
             Dim TtlBuf = Msg.RotateZ
             SetParamRotate(TtlBuf)
             frmRot2.ShowDialog()
@@ -482,13 +482,13 @@ Partial Class Mr_Smith
     ''' action is mode 16.
     ''' </summary>
     Private Sub SFromFileToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SFromFileToolStripMenuItem.Click
-        ParamRotate.Mode = 6
+        ParamRotate.Mode = opSerialIM
         Call ConnectImportedMarkerMain()
 
     End Sub
 
     Private Sub PFromFileToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles PFromFileToolStripMenuItem1.Click
-        ParamRotate.Mode = 16
+        ParamRotate.Mode = opPararelIM
         Call ConnectImportedMarkerMain()
 
     End Sub
@@ -509,12 +509,12 @@ Partial Class Mr_Smith
     End Sub
 
     Private Sub FromFileToolStripMenuItem_Click_1(sender As System.Object, e As System.EventArgs) Handles FromFileToolStripMenuItem.Click
-        ParamRotate.Mode = 6
+        ParamRotate.Mode = opSerialIM
         Call ConnectImportedMarkerMain()
     End Sub
 
     Private Sub FromFileToolStripMenuItem1_Click_1(sender As System.Object, e As System.EventArgs) Handles FromFileToolStripMenuItem1.Click
-        ParamRotate.Mode = 16
+        ParamRotate.Mode = opPararelIM
         Call ConnectImportedMarkerMain()
     End Sub
 
@@ -586,7 +586,7 @@ Partial Class Mr_Smith
     End Sub
 
     Private Sub SFromClipBoardToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SFromClipBoardToolStripMenuItem.Click
-        ParamRotate.Mode = 6
+        ParamRotate.Mode = opSerialIM
         Call ConnectPastedMarkerMain()
     End Sub
 
@@ -643,13 +643,13 @@ Partial Class Mr_Smith
     End Sub
 
     Private Sub FromClipBoardToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles FromClipBoardToolStripMenuItem.Click
-        ParamRotate.Mode = 6
+        ParamRotate.Mode = opSerialIM
         Call ConnectPastedMarkerMain()
 
     End Sub
 
     Private Sub FromClipBoardToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles FromClipBoardToolStripMenuItem1.Click
-        ParamRotate.Mode = 16
+        ParamRotate.Mode = opPararelIM
         Call ConnectPastedMarkerMain()
 
     End Sub
@@ -662,7 +662,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 4
+            ParamRotate.Mode = opSerialX
             Dim Ttlbuf = Msg.RotateSX
             SetParamRotate(Ttlbuf)
             frmRot.ShowDialog()
@@ -678,7 +678,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 3
+            ParamRotate.Mode = opSerialC
             Dim TtlBuf = Msg.RotateSC
             ParamRotate.Title = TtlBuf
             SetParamRotate(TtlBuf)
@@ -692,7 +692,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 2
+            ParamRotate.Mode = opSerialL
             Dim TtlBuf = Msg.RotateSL
             ParamRotate.Title = TtlBuf
             SetParamRotate(TtlBuf)
@@ -706,7 +706,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 1
+            ParamRotate.Mode = opSerialR
             Dim TtlBuf = Msg.RotateSR
             ParamRotate.Title = TtlBuf
             SetParamRotate(TtlBuf)
@@ -723,7 +723,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 5
+            ParamRotate.Mode = opSerialY
             Dim TtlBuf = Msg.RotateY
             SetParamRotate(TtlBuf)
             frmRot2.ShowDialog()
@@ -732,12 +732,12 @@ Partial Class Mr_Smith
     End Sub
 
     Private Sub FromClipBoardToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs) Handles FromClipBoardToolStripMenuItem2.Click
-        ParamRotate.Mode = 6
+        ParamRotate.Mode = opSerialIM
         Call ConnectPastedMarkerMain()
     End Sub
 
     Private Sub FromFileToolStripMenuItem3_Click(sender As System.Object, e As System.EventArgs) Handles FromFileToolStripMenuItem3.Click
-        ParamRotate.Mode = 6
+        ParamRotate.Mode = opSerialIM
         Call ConnectImportedMarkerMain()
     End Sub
 
@@ -749,7 +749,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 14
+            ParamRotate.Mode = opPararelX
             Dim TtlBuf = Msg.RotatePX
             ParamRotate.Title = TtlBuf
             SetParamRotate(TtlBuf)
@@ -766,7 +766,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 13
+            ParamRotate.Mode = opPararelC
             Dim TtlBuf = Msg.RotatePC
             ParamRotate.Title = TtlBuf
             SetParamRotate(TtlBuf)
@@ -781,7 +781,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 12
+            ParamRotate.Mode = opPararelL
             Dim TtlBuf = Msg.RotatePL
             ParamRotate.Title = TtlBuf
             SetParamRotate(TtlBuf)
@@ -795,7 +795,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 11
+            ParamRotate.Mode = opPararelR
             Dim TtlBuf = Msg.RotatePR
             ParamRotate.Title = TtlBuf
             SetParamRotate(TtlBuf)
@@ -813,7 +813,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 15
+            ParamRotate.Mode = opPararelZ
             Dim TtlBuf = Msg.RotateZ
             SetParamRotate(TtlBuf)
             frmRot.ShowDialog()
@@ -822,12 +822,12 @@ Partial Class Mr_Smith
     End Sub
 
     Private Sub FromClipBoardToolStripMenuItem3_Click(sender As System.Object, e As System.EventArgs) Handles FromClipBoardToolStripMenuItem3.Click
-        ParamRotate.Mode = 16
+        ParamRotate.Mode = opPararelIM
         Call ConnectPastedMarkerMain()
     End Sub
 
     Private Sub FromFileToolStripMenuItem4_Click(sender As System.Object, e As System.EventArgs) Handles FromFileToolStripMenuItem4.Click
-        ParamRotate.Mode = 16
+        ParamRotate.Mode = opPararelIM
         Call ConnectImportedMarkerMain()
     End Sub
 
@@ -840,7 +840,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 21
+            ParamRotate.Mode = opConnTL_m
             Dim TtlBuf = Msg.RotateLine
             SetParamRotate(TtlBuf)
             frmRot3.ShowDialog()
@@ -853,7 +853,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 22
+            ParamRotate.Mode = opConnTL_l
             Dim TtlBuf = Msg.RotateLine
             SetParamRotate(TtlBuf)
             frmRot3.ShowDialog()
@@ -866,7 +866,7 @@ Partial Class Mr_Smith
         Dim mk As New Mr_Smith_Marker
         If mk.CheckMarkIndex = True Then
             SetDialogPosition()
-            ParamRotate.Mode = 23
+            ParamRotate.Mode = opConnTL_d
             Dim TtlBuf = Msg.RotateLine
             SetParamRotate(TtlBuf)
             frmRot3.ShowDialog()

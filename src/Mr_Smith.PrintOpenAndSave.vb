@@ -411,30 +411,30 @@ PrnErr:
                     Input(1, TyoTmpCursor.Operation)
 
                     Select Case TyoTmpCursor.Operation
-                        Case 1
+                        Case CsrConstR
                             cmn.CsrStatus(TyoTmpCursor.MkrNum).CsrConstR = True
                             Continue For
-                        Case 2
+                        Case CsrConstG
                             cmn.CsrStatus(TyoTmpCursor.MkrNum).CsrConstG = True
                             Continue For
-                        Case 3
+                        Case CsrConstX
                             cmn.CsrStatus(TyoTmpCursor.MkrNum).CsrConstX = True
                             Continue For
-                        Case 4
+                        Case CsrConstB
                             cmn.CsrStatus(TyoTmpCursor.MkrNum).CsrConstB = True
                             Continue For
-                        Case 5
+                        Case CsrSWR
                             cnt15 = cnt15 + 1
                             cmn.CsrRec(cnt15) = TyoTmpCursor
                             Continue For
-                        Case 6
+                        Case CsrQ
                             cnt15 = cnt15 + 1
                             cmn.CsrRec(cnt15) = TyoTmpCursor
                             Continue For
-                        Case 7
+                        Case CsrConj
                             cmn.CsrStatus(TyoTmpCursor.MkrNum).CsrConj = True
                             Continue For
-                        Case 21
+                        Case CsrIpt
                             TyoTmpCursor.OperandTxt = "imported csr" & i.ToString
                             cnt15 = cnt15 + 1
                             cmn.CsrRec(cnt15) = TyoTmpCursor

@@ -61,35 +61,35 @@ Public Class Print_Chart
         Ymax = (1 / Zo.Re * 50)
         For i = 0 To LastCursor
             Select Case CsrRec(i).Operation
-                Case 1
+                Case CsrConstR
                     '''''''''''''''''''''''''''''''''''''''''''''
                     ' Plot Rc Circle
                     '
                     loader.LoadMarker(Active_frq, CsrRec(i).MkrNum, 0, Xc, Yc)
                     graph.plotX(Xc, Xmin, Xmax, 31, 1, e)
 
-                Case 2
+                Case CsrConstG
                     '''''''''''''''''''''''''''''''''''''''''''''
                     ' Plot Gc Circle
                     '
                     loader.LoadMarker(Active_frq, CsrRec(i).MkrNum, 1, Xy, Yy)
                     graph.plotB(Xy, Ymin, Ymax, 31, 1, e)
 
-                Case 3
+                Case CsrConstX
                     '''''''''''''''''''''''''''''''''''''''''''''
                     ' Plot Rcs Circle
                     '
                     loader.LoadMarker(Active_frq, CsrRec(i).MkrNum, 0, Xc, Yc)
                     graph.plotR(0, Xmax, Yc, 400, 31, 1, e)
 
-                Case 4
+                Case CsrConstB
                     '''''''''''''''''''''''''''''''''''''''''''''
                     ' Plot Gcs Circle
                     '
                     loader.LoadMarker(Active_frq, CsrRec(i).MkrNum, 1, Xy, Yy)
                     graph.plotG(0, Ymax, Yy, 400, 31, 1, e)
 
-                Case 7
+                Case CsrConj
 #Region "Plot all points of moveing point of marker."
                     ' The locus starts at sweep point 0, and the imaginary part is negated for
                     ' every plotted point. With sweep on, each point is joined to the one before,
@@ -114,10 +114,10 @@ Public Class Print_Chart
                     Enable.Circle.EraseCsr.EraseConj = True
 #End Region
 
-                Case 5
+                Case CsrSWR
                     CircleSWR(CsrRec(i).Operand.Re, 41, e)
 
-                Case 6
+                Case CsrQ
                     CircleQ(CsrRec(i).Operand.Re, 42, e)
             End Select
         Next i
@@ -319,21 +319,21 @@ Public Class Print_Chart
                 '**
                 '***************************************************************************************************
                 Select Case pm.Operation
-                    Case 0
+                    Case opNew
                         PrintNewMarker(i, e)
-                    Case 3 : TraceZmarker(FrqIndex, i, e)
-                    Case 2 : TraceZmarker(FrqIndex, i, e)
-                    Case 1 : TraceZmarker(FrqIndex, i, e)
-                    Case 4 : TraceZmarker(FrqIndex, i, e)
-                    Case 5 : TraceZmarker(FrqIndex, i, e)
-                    Case 13 : TraceYmarker(FrqIndex, i, e)
-                    Case 12 : TraceYmarker(FrqIndex, i, e)
-                    Case 11 : TraceYmarker(FrqIndex, i, e)
-                    Case 14 : TraceYmarker(FrqIndex, i, e)
-                    Case 15 : TraceYmarker(FrqIndex, i, e)
-                    Case 23 : TraceLDmarker(FrqIndex, i, e)
-                    Case 22 : TraceLWmarker(FrqIndex, i, e)
-                    Case 21 : TraceLMmarker(FrqIndex, i, e)
+                    Case opSerialC : TraceZmarker(FrqIndex, i, e)
+                    Case opSerialL : TraceZmarker(FrqIndex, i, e)
+                    Case opSerialR : TraceZmarker(FrqIndex, i, e)
+                    Case opSerialX : TraceZmarker(FrqIndex, i, e)
+                    Case opSerialY : TraceZmarker(FrqIndex, i, e)
+                    Case opPararelC : TraceYmarker(FrqIndex, i, e)
+                    Case opPararelL : TraceYmarker(FrqIndex, i, e)
+                    Case opPararelR : TraceYmarker(FrqIndex, i, e)
+                    Case opPararelX : TraceYmarker(FrqIndex, i, e)
+                    Case opPararelZ : TraceYmarker(FrqIndex, i, e)
+                    Case opConnTL_d : TraceLDmarker(FrqIndex, i, e)
+                    Case opConnTL_l : TraceLWmarker(FrqIndex, i, e)
+                    Case opConnTL_m : TraceLMmarker(FrqIndex, i, e)
                 End Select
             Next i
         End If

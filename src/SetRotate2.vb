@@ -262,10 +262,10 @@ Public Class SetRotate2
         ' InitScrollX runs before each form init, so the init reads the scroll values only after
         ' the new ranges are in place and both bars sit at 0.
         Select Case ParamRotate.Mode
-            Case 5
+            Case opSerialY
                 Call InitScrollX()
                 Call InitRotateFormSY()
-            Case 15
+            Case opPararelZ
                 Call InitScrollX()
                 Call InitRotateFormPZ()
         End Select
