@@ -349,7 +349,7 @@ L0:
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
             MkrMod = False
-            MkrSetSts.Command = 101
+            MkrSetSts.Command = opRX
             MarkerSetting()
 
         End If
@@ -361,7 +361,7 @@ L0:
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
             MkrMod = False
-            MkrSetSts.Command = 102
+            MkrSetSts.Command = opGB
             MarkerSetting()
 
         End If
@@ -373,7 +373,7 @@ L0:
         If MkrObj.CheckMarkIndex = True Then
             SetDialogPosition()
             MkrMod = False
-            MkrSetSts.Command = 103
+            MkrSetSts.Command = opMagPhase
             MarkerSetting()
 
         End If
@@ -400,19 +400,19 @@ L0:
         MsgBox(Msg, Style, Title)
         ' MkrMod True marks an edit of an existing marker. The Pset handlers set it False.
         MkrMod = True
-        ' Types 2, 3 and 4 all open command 103. Any other type leaves MkrSetSts.Command as it was
-        ' before.
+        ' Types 2, 3 and 4 all open command opMagPhase. Any other type leaves MkrSetSts.Command as it
+        ' was before.
         Select Case Dword
             Case 0 'Z
-                MkrSetSts.Command = 101
+                MkrSetSts.Command = opRX
             Case 1 'Y
-                MkrSetSts.Command = 102
+                MkrSetSts.Command = opGB
             Case 2 'S_11
-                MkrSetSts.Command = 103
+                MkrSetSts.Command = opMagPhase
             Case 3 'Z
-                MkrSetSts.Command = 103
+                MkrSetSts.Command = opMagPhase
             Case 4 'Y
-                MkrSetSts.Command = 103
+                MkrSetSts.Command = opMagPhase
         End Select
         MarkerSetting()
     End Sub
@@ -912,15 +912,15 @@ L0:
         MkrMod = True
         Select Case Dword
             Case 0 'Z
-                MkrSetSts.Command = 101
+                MkrSetSts.Command = opRX
             Case 1 'Y
-                MkrSetSts.Command = 102
+                MkrSetSts.Command = opGB
             Case 2 'S_11
-                MkrSetSts.Command = 103
+                MkrSetSts.Command = opMagPhase
             Case 3 'Z
-                MkrSetSts.Command = 103
+                MkrSetSts.Command = opMagPhase
             Case 4 'Y
-                MkrSetSts.Command = 103
+                MkrSetSts.Command = opMagPhase
         End Select
         MarkerSetting()
     End Sub

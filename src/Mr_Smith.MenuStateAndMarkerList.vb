@@ -428,7 +428,7 @@ Partial Friend Class Mr_Smith
         ' The new marker takes the current chart's type, and the values set here feed the dialog
         ' opened by MarkerSetting.
         MkrSetSts.MarkerType = Sys.ChartType
-        MkrSetSts.Command = 100
+        MkrSetSts.Command = opMouse
         Call MarkerSetting()
         ' EndStatus is False when the dialog was not completed or CheckMarkIndex failed. The mouse
         ' point is then plotted again with code 15.

@@ -34,13 +34,10 @@ Public Class Mr_Smith_Marker
     End Function
 
     Friend Function CheckMarkIndex() As Boolean
-        Dim LstMkr As Short = CShort(LastMarker)
-        Dim MaxMkr As Short = 32
-
         ' Refuses a new marker only when index 31, the last slot of the table, is reached and
         ' already set at every frequency point. The message says markers can be set up to number
         ' 31.
-        If LstMkr >= MaxMkr - 1 And ChkAllFrqMkrSetting() Then
+        If LastMarker >= MaxMarker - 1 And ChkAllFrqMkrSetting() Then
             Call Beep()
             MsgBox("設定できるマーカの数は" + Str(31) + "番までです", MsgBoxStyle.Critical, "Mr.Smith")
             CheckMarkIndex = False

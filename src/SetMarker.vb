@@ -182,12 +182,12 @@ Public Class SetMarker
         Dim UTL As New UTL1
         Dim val As COMPLEX
         Dim Mkrval As Integer
-        ' 100 takes the mouse position, 101 impedance (Ω), 102 admittance (S), 103 reflection
-        ' coefficient as magnitude and angle. Any other value leaves the designer's controls and
-        ' only sets the comment.
+        ' opMouse takes the mouse position, opRX impedance (Ω), opGB admittance (S), opMagPhase
+        ' reflection coefficient as magnitude and angle. Any other value leaves the designer's
+        ' controls and only sets the comment.
         Select Case MkrSetSts.Command
 
-            Case 100
+            Case opMouse
                 Zvalue.Visible = True
                 Zvalue.Enabled = True
                 ZRe.Visible = False
@@ -216,7 +216,7 @@ Public Class SetMarker
                 ' mode.
                 Comment = Msg.MkrCommentTxt6
 
-            Case 101
+            Case opRX
                 Zvalue.Visible = False
                 Zvalue.Enabled = False
                 ZRe.Visible = True
@@ -240,7 +240,7 @@ Public Class SetMarker
                     Comment = Msg.MkrCommentTxt3 & Comment
                 End If
 
-            Case 102
+            Case opGB
                 Zvalue.Visible = False
                 Zvalue.Enabled = False
                 ZRe.Visible = True
@@ -261,7 +261,7 @@ Public Class SetMarker
                     Comment = Msg.MkrCommentTxt4 & Comment
                 End If
 
-            Case 103
+            Case opMagPhase
                 Zvalue.Visible = False
                 Zvalue.Enabled = False
                 ZRe.Visible = True
@@ -304,7 +304,7 @@ Public Class SetMarker
             chk = False
         End If
         ' Mouse mode always stores the value and closes.
-        If MkrSetSts.Command = 100 Then
+        If MkrSetSts.Command = opMouse Then
             SetMkr = True
             EndMkr = True
         ElseIf Sys.FrqSweep = False Then
@@ -339,7 +339,7 @@ Public Class SetMarker
         Dim KmgSts, KmgStsIm As Boolean
         If SetMkr = True Then
             Select Case MkrSetSts.Command
-                Case 100
+                Case opMouse
                     Select Case MkrSetSts.MarkerType
                         Case 0
                             NewMkrTp = 0
@@ -355,17 +355,17 @@ Public Class SetMarker
                     ' NewMkrTp says admittance, so the stored Re and Im match the type.
                     Call common.GammatoZ(MouseRe, MouseIm, Re, Im)
                     If NewMkrTp = 1 Then Call common.YtoZ(Re, Im, Re, Im)
-                Case 101
+                Case opRX
                     NewMkrTp = 0
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, KmgSts)
                     Im = UTL.KMG(ZIm.Text, KmgStsIm)
-                Case 102
+                Case opGB
                     NewMkrTp = 1
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, KmgSts)
                     Im = UTL.KMG(ZIm.Text, KmgStsIm)
-                Case 103
+                Case opMagPhase
                     NewMkrTp = 2
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, KmgSts)
@@ -463,7 +463,7 @@ Public Class SetMarker
         Dim common As New Mr_Smith_common
         ' In mouse mode one value applies to every frequency, so any click restores the full
         ' selection.
-        If MkrSetSts.Command = 100 Then
+        If MkrSetSts.Command = opMouse Then
             Beep()
             Call SelectAllFrequency()
             OK_button.Focus()
@@ -488,7 +488,7 @@ Public Class SetMarker
         End If
         If SetMkr = True Then
             Select Case MkrSetSts.Command
-                Case 100
+                Case opMouse
                     Select Case MkrSetSts.MarkerType
                         Case 0
                             NewMkrTp = 0
@@ -502,17 +502,17 @@ Public Class SetMarker
                     MouseIm = MkrSetSts.MousePoint.Im
                     Call common.GammatoZ(MouseRe, MouseIm, Re, Im)
                     If NewMkrTp = 1 Then Call common.YtoZ(Re, Im, Re, Im)
-                Case 101
+                Case opRX
                     NewMkrTp = 0
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, chk)
                     Im = UTL.KMG(ZIm.Text, chkIm)
-                Case 102
+                Case opGB
                     NewMkrTp = 1
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, chk)
                     Im = UTL.KMG(ZIm.Text, chkIm)
-                Case 103
+                Case opMagPhase
                     NewMkrTp = 2
                     Mkrval = 0
                     Re = UTL.KMG(ZRe.Text, chk)
