@@ -102,7 +102,7 @@ Public Class SetSWR
 
         Dim util1 As New UTL1
         Dim csr As CursorStatus
-        Dim lastCSR% = CInt(LastCursor), MaxCursor As Integer = 128
+        Dim lastCSR% = LastCursor
         Dim Value#
         Dim NonZero As Boolean
 
