@@ -389,7 +389,7 @@ Private Sub ImportCsrMain(ByVal tp As Integer)
 
             '...........................................
             If LastCursor = 0 Then
-                ' An empty list is LastCursor = 0 with slot 0 at NOP, and that slot is reused
+                ' An empty list is LastCursor = 0 with slot 0 at operation 0, and that slot is reused
                 ' instead of appending.
                 If (CsrRec(0).Operation = 0) Then
                     i = LastCursor
@@ -418,9 +418,9 @@ Private Sub ImportCsrMain(ByVal tp As Integer)
                 TypCsrName.ShowDialog()
                 MainWindow.Refresh() 'it can rewrite marker information.
             Else
-                ' On failure the record becomes NOP and the table counter is rolled back. The cursor
-                ' counter is rolled back only for a slot other than 0; a NOP slot 0 is reused by the
-                ' next import.
+                ' On failure the record's operation becomes 0 and the table counter is rolled back.
+                ' The cursor counter is rolled back only for a slot other than 0; an empty slot 0 is
+                ' reused by the next import.
                 With CsrRec(i)
                     .Operation = 0
                     .Operand.Re = 0

@@ -473,8 +473,8 @@ L1:
                         ErrMsg = Msg.LoadMkrErrMsg1
                         Input(1, Re0)
                         Input(1, Im0)
-                        ' Tp sets how the two columns are read. CTy is polar and converted with
-                        ' XY, RTx is reflection taken as is, and ZTz is impedance converted to
+                        ' Tp sets how the two columns are read. mkS is polar and converted with
+                        ' XY, mkG is reflection taken as is, and mkZ is impedance converted to
                         ' reflection.
                         Select Case Tp
                             Case mkS

@@ -445,7 +445,7 @@ PrnErr:
 
                 Next i
                 ' LastCursor now counts only the kept records; with none kept it is 0, and slot 0
-                ' stays at NOP as the ReDim above left it.
+                ' stays at operation 0 as the ReDim above left it.
                 cmn.LastCursor = Math.Max(cnt15, 0)
                 If TableCheck = True Then
                     Input(1, cmn.LastCsrTable)

@@ -227,7 +227,7 @@ Public Class Mr_Smith_Marker
                 Mkr(frq, LastMarker).Norm = False
             Case mkW
                 ' Re is taken as SWR and converted with SWRtoGamma, then passed with Im to XY, the
-                ' same path as XYPlane input.
+                ' same path as mkS input.
                 swr = calc.SWRtoGamma(Re)
                 calc.XY(swr, Im, Rnml, Ixnml)
                 Mkr(frq, LastMarker).Norm = False
